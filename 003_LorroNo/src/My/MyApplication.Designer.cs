@@ -1,0 +1,16 @@
+using System.ComponentModel;
+using System.Diagnostics;
+using Microsoft.VisualBasic.ApplicationServices;
+
+namespace LorroNo.My
+{
+    [EditorBrowsable(EditorBrowsableState.Never)]
+    [System.CodeDom.Compiler.GeneratedCode("MyTemplate", "8.0.0.0")]
+    internal class MyApplication : ApplicationBase
+    {
+        [DebuggerNonUserCode]
+        public MyApplication() : base()
+        {
+        }
+    }
+}
