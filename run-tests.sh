@@ -1,0 +1,22 @@
+#!/bin/bash
+# Builds every part, the stand-ins and the tests (All.slnx), then runs each test project under Mono
+# with xunit's console runner, in Xvfb when there is no display. Last line: "N passed, N failed".
+cd "$(dirname "$0")" || exit 1
+dotnet build All.slnx -nologo -v q -clp:ErrorsOnly || { echo "0 passed, 1 failed"; exit 1; }
+export MONO_IOMAP=all
+if [ -z "${DISPLAY:-}" ]; then
+  Xvfb :97 -screen 0 1280x1024x24 >/dev/null 2>&1 & XVFB=$!; export DISPLAY=:97; sleep 1
+fi
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+passed=0; failed=0
+for dll in */tests/bin/Debug/*.Tests.dll; do
+  out=$(cd "$(dirname "$dll")" && mono "$runner" "$(basename "$dll")" -noshadow -parallel none 2>&1)
+  echo "$out" | grep -vE '^\s*$'
+  total=$(echo "$out" | sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\).*/\1 \2 \3/p' | tail -1)
+  if [ -z "$total" ]; then failed=$((failed+1)); continue; fi
+  set -- $total
+  passed=$((passed + $1 - $3)); failed=$((failed + $2 + $3))
+done
+[ -n "${XVFB:-}" ] && kill $XVFB
+echo "$passed passed, $failed failed"
+[ "$failed" -eq 0 ]
