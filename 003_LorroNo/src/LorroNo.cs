@@ -383,6 +383,7 @@ namespace LorroNo
                 int aryIndex = 0;
                 string input = "";
                 aryIndex = 0;
+                this._result = null;
                 int c = 0;
                 short num5 = checked((short)(this.PageCount - 1));
                 for (short I = (short)c; I <= num5; I = checked((short)(I + 1)))
