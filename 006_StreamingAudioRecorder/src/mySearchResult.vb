@@ -23,6 +23,7 @@ Public Class mySearchResult
         ' Top docking stacks entries; the panel's AutoScroll scrolls them once they overflow.
         .Dock = DockStyle.Top
       End With
+      AddHandler newItem.AddToDownload, AddressOf Add2Download
       .Controls.Add(newItem)
       .Refresh()
     End With

@@ -55,11 +55,6 @@ namespace AudioSoundRecorder
         public int EncodeWmaVBRQuality { get; set; }
         public short SilenceThreshold { get; set; }
 
-        bool ready;
-
-        /// <summary>Must come before recording; the devices answer without it.</summary>
-        public void InitRecordingSystem() { ready = true; }
-
         public short GetInputDevicesCount() { return (short)SoundSystem.Recording.Count; }
         public string GetInputDeviceDesc(short nDevice) { return SoundSystem.Recording[nDevice].FullName; }
         public short GetInputDeviceChannelsCount(short nDevice) { return (short)SoundSystem.Recording[nDevice].Channels.Count; }
@@ -75,5 +70,6 @@ namespace AudioSoundRecorder
         public string GetOutputDeviceDesc(short nDevice) { return SoundSystem.Playback[nDevice].FullName; }
         public short GetMixersCount() { return GetOutputDevicesCount(); }
         public string GetMixerDesc(short nMixer) { return GetOutputDeviceDesc(nMixer); }
+        public void SetMixerMasterVolume(short nMixer, short nVolume) { }
     }
 }

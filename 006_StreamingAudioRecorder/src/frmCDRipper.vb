@@ -1,0 +1,3 @@
+Public Class frmCDRipper
+    Inherits Form
+End Class

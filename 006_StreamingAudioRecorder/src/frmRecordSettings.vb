@@ -1,0 +1,3 @@
+Public Class frmRecordSettings
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class frmTrialVersionReminder
+    Inherits Form
+End Class
