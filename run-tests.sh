@@ -2,12 +2,15 @@
 # Builds every part, the stand-ins and the tests (All.slnx), then runs each test project under Mono
 # with xunit's console runner, in Xvfb when there is no display. Last line: "N passed, N failed".
 cd "$(dirname "$0")" || exit 1
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 dotnet build All.slnx -nologo -v q -clp:ErrorsOnly || { echo "0 passed, 1 failed"; exit 1; }
 export MONO_IOMAP=all
+# Settings (Mono's registry), Application.UserAppDataPath and runs' files go to a fresh home.
+export HOME=$(mktemp -d)
+unset XDG_CONFIG_HOME
 if [ -z "${DISPLAY:-}" ]; then
   Xvfb :97 -screen 0 1280x1024x24 >/dev/null 2>&1 & XVFB=$!; export DISPLAY=:97; sleep 1
 fi
-runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 passed=0; failed=0
 for dll in */tests/bin/Debug/*.Tests.dll; do
   out=$(cd "$(dirname "$dll")" && mono "$runner" "$(basename "$dll")" -noshadow -parallel none 2>&1)

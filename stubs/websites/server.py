@@ -5,6 +5,8 @@ Runs as an HTTP proxy on 127.0.0.1 (point http_proxy at it), so the code's addre
 they are. It answers as:
   www.goear.com    search.php?q=KEY&p=PAGE (also as a POST body), tracker758.php?f=ID  (from songs.txt)
   www.mp3tube.net  rss.php                                        (from songs.txt)
+  www.support-service.example  licence/check.php: the licence server, which refuses every
+                   registration ("INVALID")
 Any other request is served as a static file from the folder given with --files.
 Usage: server.py PORT [--files DIR]
 """
@@ -45,7 +47,12 @@ def rss(query):
     return '<?xml version="1.0"?>\n<root>\n%s</root>' % items
 
 
-SITES = {("www.goear.com", "/search.php"): search, ("www.goear.com", "/tracker758.php"): tracker,
+def licence(query):
+    return "INVALID"
+
+
+SITES = {("www.support-service.example", "/licence/check.php"): licence,
+         ("www.goear.com", "/search.php"): search, ("www.goear.com", "/tracker758.php"): tracker,
          ("www.mp3tube.net", "/rss.php"): rss}
 
 

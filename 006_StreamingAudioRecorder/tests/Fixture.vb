@@ -1,0 +1,50 @@
+Imports System.IO
+Imports Xunit
+
+' The stand-ins every test of the main program runs with: a fresh copy of the stand-in sound
+' system, the stand-in web sites as proxy (serving "web" for other addresses), and the stand-in
+' opener, which records what it is given in "opened.txt".
+Public Class StandIns
+    Implements IDisposable
+
+    Public Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../.."))
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "sar-" & Guid.NewGuid.ToString)
+    ReadOnly server As Process
+
+    Public Sub New()
+        Directory.CreateDirectory(Path.Combine(Folder, "sound"))
+        Directory.CreateDirectory(Path.Combine(Folder, "web", "update", "StreamingAudioRecorder"))
+        For Each file As String In {"devices.txt", "capture/microphone.wav", "capture/system.wav"}
+            Directory.CreateDirectory(Path.GetDirectoryName(Path.Combine(Folder, "sound", file)))
+            IO.File.Copy(Path.Combine(Root, "stubs/sound", file), Path.Combine(Folder, "sound", file))
+        Next
+        Environment.SetEnvironmentVariable("ZENVITOR_SOUND", Path.Combine(Folder, "sound"))
+        Environment.SetEnvironmentVariable("ZENVITOR_OPENED", Path.Combine(Folder, "opened.txt"))
+        Environment.SetEnvironmentVariable("PATH", Path.Combine(Root, "stubs/opener") & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
+        Dim port As Integer = New Random().Next(50000, 60000)
+        server = Process.Start(New ProcessStartInfo("python3", Root & "/stubs/websites/server.py " & port & " --files " & Path.Combine(Folder, "web")) With {.UseShellExecute = False})
+        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("127.0.0.1", port)
+        Threading.Thread.Sleep(800)
+        StreamingAudioRecorder.Config.Recording_ShowQuickSettings = False
+    End Sub
+
+    Public Function Opened() As String()
+        Dim file As String = Path.Combine(Folder, "opened.txt")
+        For i As Integer = 0 To 20
+            If IO.File.Exists(file) Then Return IO.File.ReadAllLines(file)
+            Threading.Thread.Sleep(100)
+        Next
+        Return {}
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        server.Kill()
+        StreamingAudioRecorder.Tools.Audio.KillZenvitorAudioRepeater()
+    End Sub
+End Class
+
+<CollectionDefinition("program")>
+Public Class ProgramCollection
+    Implements ICollectionFixture(Of StandIns)
+End Class
