@@ -21,7 +21,15 @@ Public Class UpdaterTests
         File.WriteAllText(Path.Combine(folder, "server", "Demo.exe"), "new program")
         Environment.CurrentDirectory = folder
         server = Process.Start(New ProcessStartInfo("python3", root & "/stubs/websites/server.py " & port & " --files server") With {.UseShellExecute = False})
-        Threading.Thread.Sleep(700)
+        For i As Integer = 0 To 50
+            Try
+                Using client As New Net.Sockets.TcpClient("127.0.0.1", port)
+                End Using
+                Exit For
+            Catch ex As Net.Sockets.SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
         Net.WebRequest.DefaultWebProxy = Nothing
         form.BasicPath = Path.Combine(folder, "base")
         form.AppName = "Demo"

@@ -22,9 +22,12 @@ Module Config
         SaveSetting("StreamingAudioRecorder", "Settings", key, CStr(value))
     End Sub
 
+    ''' <summary>
+    ''' The user's music folder, made when missing (a new Linux home may have none).
+    ''' </summary>
     Private ReadOnly Property MyMusic As String
         Get
-            Return Environment.GetFolderPath(Environment.SpecialFolder.MyMusic)
+            Return IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.MyMusic)).FullName
         End Get
     End Property
 

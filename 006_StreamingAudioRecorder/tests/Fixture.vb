@@ -25,7 +25,15 @@ Public Class StandIns
         Dim port As Integer = New Random().Next(50000, 60000)
         server = Process.Start(New ProcessStartInfo("python3", Root & "/stubs/websites/server.py " & port & " --files " & Path.Combine(Folder, "web")) With {.UseShellExecute = False})
         Net.WebRequest.DefaultWebProxy = New Net.WebProxy("127.0.0.1", port)
-        Threading.Thread.Sleep(800)
+        For i As Integer = 0 To 50
+            Try
+                Using client As New Net.Sockets.TcpClient("127.0.0.1", port)
+                End Using
+                Exit For
+            Catch ex As Net.Sockets.SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
         StreamingAudioRecorder.Config.Recording_ShowQuickSettings = False
     End Sub
 

@@ -106,6 +106,8 @@ namespace AudioSoundRecorder
                 : nDevice < 0 || nDevice >= SoundSystem.Recording.Count ? enumErrorCodes.errInvalidDevice
                 : enumErrorCodes.errNoError;
             if (LastError != enumErrorCodes.errNoError) return LastError;
+            // Windows paths: the program may join folder and name with a backslash.
+            if (Path.DirectorySeparatorChar == '/') strOutputPathname = strOutputPathname.Replace('\\', '/');
             Device device = SoundSystem.Recording[nDevice];
             byte[] capture;
             short channels, bits;

@@ -75,6 +75,7 @@ int64_t mciSendString(const char *command, char *ret, int32_t len, void *hwnd) {
         char path[4096]; long ms;
         if (!b || b - a - 1 >= (long)sizeof path) return 274;
         memcpy(path, a + 1, b - a - 1); path[b - a - 1] = 0;
+        for (char *c = path; *c; c++) if (*c == '\\') *c = '/';   /* Windows paths */
         if ((ms = file_length(path)) < 0) return 275;            /* MCIERR_FILE_NOT_FOUND */
         is_open = 1; mode = STOPPED; repeat = 0; base_ms = 0; length_ms = ms; volume = 1000; audio_on = 1;
         return 0;
