@@ -42,13 +42,13 @@ namespace AudioSoundRecorder
         public void AnalyzeFullSound() { }
     }
 
-    /// <summary>What the last session recorded.</summary>
-    public class RecordedSoundInfo
+    /// <summary>What the last session recorded, or the sound loaded for editing and exporting.</summary>
+    public partial class RecordedSoundInfo
     {
         internal int duration;
         public int GetDuration() { return duration; }
         public string GetFormattedDuration(bool bShowHours, bool bShowMilliseconds) { return AudioSoundRecorder.FormatTime(duration, bShowHours, bShowMilliseconds); }
-        public void FreeMemory() { duration = 0; }
+        public void FreeMemory() { duration = 0; pcm = null; }
     }
 
     public partial class AudioSoundRecorder
@@ -66,7 +66,8 @@ namespace AudioSoundRecorder
         public bool DiscardSilence { get; set; }
         public enumErrorCodes LastError { get; private set; }
         public enumPlayerStatuses Status { get; private set; }
-        public RecordedSoundInfo RecordedSound { get; } = new RecordedSoundInfo();
+        RecordedSoundInfo recordedSound;
+        public RecordedSoundInfo RecordedSound { get { return recordedSound ?? (recordedSound = new RecordedSoundInfo(this)); } }
         public SpectrumDisplay DisplaySpectrum { get; } = new SpectrumDisplay();
         public WaveformAnalyzer DisplayWaveformAnalyzer { get; } = new WaveformAnalyzer();
 
