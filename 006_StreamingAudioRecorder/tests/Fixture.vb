@@ -37,13 +37,14 @@ Public Class StandIns
         StreamingAudioRecorder.Config.Recording_ShowQuickSettings = False
     End Sub
 
-    Public Function Opened() As String()
+    ' Whether the opener was given the text (it runs on its own, so this waits a little).
+    Public Function WasOpened(ByVal text As String) As Boolean
         Dim file As String = Path.Combine(Folder, "opened.txt")
-        For i As Integer = 0 To 20
-            If IO.File.Exists(file) Then Return IO.File.ReadAllLines(file)
+        For i As Integer = 0 To 30
+            If IO.File.Exists(file) AndAlso IO.File.ReadAllLines(file).Contains(text) Then Return True
             Threading.Thread.Sleep(100)
         Next
-        Return {}
+        Return False
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

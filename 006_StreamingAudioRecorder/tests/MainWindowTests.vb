@@ -47,7 +47,7 @@ Public Class MainWindowTests
         End Using
         Assert.Equal(standIns.Folder, Config.Download_OutputFolder)
         Assert.False(Config.Download_PlaySound)
-        Assert.Contains(standIns.Folder, standIns.Opened)
+        Assert.True(standIns.WasOpened(standIns.Folder))
     End Sub
 
     <Fact>
@@ -55,9 +55,8 @@ Public Class MainWindowTests
         Dim window As New frmMain
         window.MyMainForm1.munHelp_OnlineSupport.PerformClick()
         window.MyMainForm1.SupportToolStripMenuItem.PerformClick()
-        Threading.Thread.Sleep(500)
-        Assert.Contains(Config.URL_OnlineHelp, standIns.Opened)
-        Assert.Contains(Config.URL_Support, standIns.Opened)
+        Assert.True(standIns.WasOpened(Config.URL_OnlineHelp))
+        Assert.True(standIns.WasOpened(Config.URL_Support))
     End Sub
 
     <Fact>

@@ -1,6 +1,7 @@
 // Stand-in sound system: the devices of this machine's stand-in sound card, read from
 // $ZENVITOR_SOUND/devices.txt (see that file), and the default playback device, kept in
-// $ZENVITOR_SOUND/default-playback.txt. Every sound stand-in reads it, so all agree.
+// $ZENVITOR_SOUND/default-playback.txt, and its CD drives and burners. Every sound stand-in reads
+// it, so all agree.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -22,6 +23,8 @@ namespace StandInSound
         public List<Channel> Channels = new List<Channel>();
         /// <summary>The WAV file a recording device captures.</summary>
         public string CaptureFile;
+        /// <summary>A CD drive's disc (a folder of WAV tracks) or a burner's (a folder burning fills).</summary>
+        public string Disc;
         public string FullName { get { return Name + " (" + DeviceName + ")"; } }
     }
 
@@ -57,6 +60,12 @@ namespace StandInSound
                     CaptureFile = Path.Combine(Folder, f[5])
                 }).ToList();
             }
+        }
+
+        /// <summary>The CD drives (kind "cd-drive") or burners ("cd-burner").</summary>
+        public static List<Device> Cd(string kind)
+        {
+            return Lines().Where(f => f[0] == kind).Select(f => new Device { Name = f[1], Disc = Path.Combine(Folder, f[2]) }).ToList();
         }
 
         static int Setting(string key)
