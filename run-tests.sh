@@ -9,7 +9,10 @@ export MONO_IOMAP=all
 export HOME=$(mktemp -d)
 unset XDG_CONFIG_HOME
 if [ -z "${DISPLAY:-}" ]; then
-  Xvfb :97 -screen 0 1280x1024x24 >/dev/null 2>&1 & XVFB=$!; export DISPLAY=:97; sleep 1
+  display=$(mktemp)
+  Xvfb -displayfd 3 -screen 0 1280x1024x24 3>"$display" >/dev/null 2>&1 & XVFB=$!
+  for i in $(seq 100); do [ -s "$display" ] && break; sleep 0.1; done
+  export DISPLAY=:$(cat "$display")
 fi
 passed=0; failed=0
 for dll in */tests/bin/Debug/*.Tests.dll; do
