@@ -16,7 +16,7 @@ if [ -z "${DISPLAY:-}" ]; then
 fi
 passed=0; failed=0
 for dll in */tests/bin/Debug/*.Tests.dll; do
-  out=$(cd "$(dirname "$dll")" && timeout 900 mono "$runner" "$(basename "$dll")" -noshadow -parallel none 2>&1)
+  out=$(cd "$(dirname "$dll")" && timeout 900 mono "$runner" "$(basename "$dll")" -noshadow -noappdomain -parallel none 2>&1)
   echo "$out" | grep -vE '^\s*$'
   total=$(echo "$out" | sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\).*/\1 \2 \3/p' | tail -1)
   if [ -z "$total" ]; then failed=$((failed+1)); continue; fi

@@ -4,7 +4,7 @@ Imports ElmeRen
 Imports Xunit
 
 Public Class AudioIdentifyTests
-    Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../.."))
+    Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "../../../.."))
 
     ' A copy of the sample MP3 (stubs/gnwrapper/sample.mp3, in the stand-in service's catalogue).
     Shared Function Mp3() As String

@@ -11,11 +11,11 @@ Public Class CoreAudioTests
     ReadOnly recorder As New AudioSoundRecorder.AudioSoundRecorder
 
     Public Sub New()
-        Dim root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../.."))
+        Dim root As String = Path.GetFullPath(Path.Combine(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "../../../.."))
         Directory.CreateDirectory(sound)
         File.Copy(Path.Combine(root, "stubs/sound/devices.txt"), Path.Combine(sound, "devices.txt"))
         Environment.SetEnvironmentVariable("ZENVITOR_SOUND", sound)
-        Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
+        Environment.CurrentDirectory = IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location)
         recorder.InitRecordingSystem()
     End Sub
 

@@ -8,7 +8,7 @@ using Xunit;
 // Starts the stand-in web sites (stubs/websites/server.py) and sends every request through them.
 public class WebSites : IDisposable
 {
-    public static readonly string Root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../.."));
+    public static readonly string Root = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(typeof(WebSites).Assembly.Location), "../../../.."));
     readonly Process server;
     public readonly WebProxy Proxy;
 

@@ -14,7 +14,7 @@ Public Class UpdaterTests
     ReadOnly port As Integer = New Random().Next(40000, 50000)
 
     Public Sub New()
-        Dim root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../.."))
+        Dim root As String = Path.GetFullPath(Path.Combine(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "../../../.."))
         Directory.CreateDirectory(Path.Combine(folder, "server"))
         Directory.CreateDirectory(Path.Combine(folder, "base", "Demo"))
         File.WriteAllBytes(Path.Combine(folder, "server", "data.bin"), New Byte(99999) {})

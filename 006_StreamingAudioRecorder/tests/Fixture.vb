@@ -7,7 +7,7 @@ Imports Xunit
 Public Class StandIns
     Implements IDisposable
 
-    Public Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../.."))
+    Public Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "../../../.."))
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "sar-" & Guid.NewGuid.ToString)
     ReadOnly server As Process
 
@@ -21,7 +21,7 @@ Public Class StandIns
         Environment.SetEnvironmentVariable("ZENVITOR_SOUND", Path.Combine(Folder, "sound"))
         Environment.SetEnvironmentVariable("ZENVITOR_OPENED", Path.Combine(Folder, "opened.txt"))
         Environment.SetEnvironmentVariable("PATH", Path.Combine(Root, "stubs/opener") & ":" & Environment.GetEnvironmentVariable("PATH"))
-        Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
+        Environment.CurrentDirectory = IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location)
         Dim port As Integer = New Random().Next(50000, 60000)
         server = Process.Start(New ProcessStartInfo("python3", Root & "/stubs/websites/server.py " & port & " --files " & Path.Combine(Folder, "web")) With {.UseShellExecute = False})
         Net.WebRequest.DefaultWebProxy = New Net.WebProxy("127.0.0.1", port)

@@ -63,7 +63,7 @@ Public Class MainWindowTests
     Public Sub AboutShowsTheVersionAndTheTrialState()
         Using about As New frmAbout With {.ShowReg = True}
             about.Show()
-            Assert.Contains("version 1.0.0", about.lblVersion.Text)
+            Assert.EndsWith("version " & My.Application.Info.Version.ToString, about.lblVersion.Text)
             Assert.Equal("Unregistered (trial version)", about.lblReg.Text)
         End Using
     End Sub
@@ -85,9 +85,11 @@ Public Class MainWindowTests
     <Fact>
     Public Sub TheUpdateCheckComparesVersions()
         Dim update As String = Path.Combine(standIns.Folder, "web", "update", "StreamingAudioRecorder", "update.xml")
-        File.WriteAllText(update, "<Zenvitor><AppVersion>1.0.1</AppVersion></Zenvitor>")
+        ' This program's version is the running program's (here the test runner's).
+        Dim current As Version = My.Application.Info.Version
+        File.WriteAllText(update, "<Zenvitor><AppVersion>" & current.Major & "." & current.Minor + 1 & "</AppVersion></Zenvitor>")
         Assert.True(Func.DetectedNewVersion)
-        File.WriteAllText(update, "<Zenvitor><AppVersion>1.0</AppVersion></Zenvitor>")
+        File.WriteAllText(update, "<Zenvitor><AppVersion>" & current.ToString & "</AppVersion></Zenvitor>")
         Assert.False(Func.DetectedNewVersion)
         File.Delete(update)
         Assert.False(Func.DetectedNewVersion)
