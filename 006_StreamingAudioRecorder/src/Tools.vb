@@ -71,6 +71,16 @@ Module Tools
     End Function
 
     ''' <summary>
+    ''' A file to open, or "" when cancelled.
+    ''' </summary>
+    Public Function GetOpenFileName(ByVal filter As String) As String
+        Using dialog As New OpenFileDialog With {.Filter = filter}
+            If dialog.ShowDialog() = DialogResult.OK Then Return dialog.FileName
+        End Using
+        Return ""
+    End Function
+
+    ''' <summary>
     ''' 1536 with 2 decimals gives "1.5 KB".
     ''' </summary>
     Public Function FormatSize(ByVal nDataSize As Long, ByVal decimals As Integer) As String

@@ -38,14 +38,10 @@ Public Class frmID3Tags
     End Sub
 
     Private Sub frmID3Tags_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        If _path = "" Then _path = Tools.GetOpenFileName("Audio files|*.mp3;*.aac|All files|*.*")
         If _path = "" Then
-            Using dialog As New OpenFileDialog With {.Filter = "Audio files|*.mp3;*.aac|All files|*.*"}
-                If dialog.ShowDialog() <> DialogResult.OK Then
-                    BeginInvoke(New MethodInvoker(AddressOf Close))
-                    Return
-                End If
-                _path = dialog.FileName
-            End Using
+            BeginInvoke(New MethodInvoker(AddressOf Close))
+            Return
         End If
         lblFile.Text = _path
         ShowTags(AudioIdentify.get_tags_from_File(_path))

@@ -32,6 +32,7 @@ namespace AudioSoundRecorder
         /// <summary>Loads (decodes) an audio file; its duration and bitrate become this sound's.</summary>
         public enumErrorCodes LoadSound(string strPathname)
         {
+            if (Path.DirectorySeparatorChar == '/') strPathname = strPathname.Replace('\\', '/');
             var data = new MemoryStream();
             if (!File.Exists(strPathname) || Run("ffmpeg", "-v error -i \"" + strPathname + "\" -f s16le -ac 2 -ar 44100 -", data) == null || data.Length == 0)
                 return enumErrorCodes.errCannotCreateFile;

@@ -8,7 +8,7 @@ namespace WaveLib.AudioMixer
 {
     public enum MixerType { Recording, Playback }
 
-    public enum MIXERLINE_COMPONENTTYPE { SRC_MICROPHONE, SRC_LINE, SRC_ANALOG }
+    public enum MIXERLINE_COMPONENTTYPE { SRC_MICROPHONE }
 
     public class MixerDetail
     {
@@ -41,11 +41,10 @@ namespace WaveLib.AudioMixer
         readonly Device device;
         internal MixerLines(Device device) { this.device = device; }
 
-        /// <summary>The default device's first channel of that kind, or Nothing.</summary>
+        /// <summary>The default device's first microphone channel, or Nothing.</summary>
         public MixerLine GetMixerFirstLineByComponentType(MIXERLINE_COMPONENTTYPE type)
         {
-            string wanted = type == MIXERLINE_COMPONENTTYPE.SRC_MICROPHONE ? "MIC" : type == MIXERLINE_COMPONENTTYPE.SRC_LINE ? "LINEIN" : "ANALOG";
-            int source = device == null ? -1 : device.Channels.FindIndex(c => c.Type == wanted);
+            int source = device == null ? -1 : device.Channels.FindIndex(c => c.Type == "MIC");
             return source < 0 ? null : new MixerLine { Name = device.Channels[source].Name, Source = source };
         }
     }
