@@ -8,21 +8,25 @@ export MONO_IOMAP=all
 # Settings (Mono's registry), Application.UserAppDataPath and runs' files go to a fresh home.
 export HOME=$(mktemp -d)
 unset XDG_CONFIG_HOME
-if [ -z "${DISPLAY:-}" ]; then
-  display=$(mktemp)
-  Xvfb -displayfd 3 -screen 0 1280x1024x24 3>"$display" >/dev/null 2>&1 & XVFB=$!
-  for i in $(seq 100); do [ -s "$display" ] && break; sleep 0.1; done
-  export DISPLAY=:$(cat "$display")
-fi
+# Without a display, each test project gets its own Xvfb on a free display (-noreset: the server
+# is not regenerated when the last window closes).
+own_display=${DISPLAY:-}
 passed=0; failed=0
 for dll in */tests/bin/Debug/*.Tests.dll; do
+  if [ -z "$own_display" ]; then
+    display=$(mktemp)
+    Xvfb -displayfd 3 -noreset -screen 0 1280x1024x24 3>"$display" >>"$HOME/xvfb.log" 2>&1 & XVFB=$!
+    for i in $(seq 100); do [ -s "$display" ] && break; sleep 0.1; done
+    export DISPLAY=:$(cat "$display")
+  fi
   out=$(cd "$(dirname "$dll")" && timeout 900 mono "$runner" "$(basename "$dll")" -noshadow -noappdomain -parallel none 2>&1)
+  [ -n "${XVFB:-}" ] && { kill $XVFB; wait $XVFB 2>/dev/null; }
   echo "$out" | grep -vE '^\s*$'
+  echo "$out" | grep -q "Could not open display" && cat "$HOME/xvfb.log"
   total=$(echo "$out" | sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\).*/\1 \2 \3/p' | tail -1)
   if [ -z "$total" ]; then failed=$((failed+1)); continue; fi
   set -- $total
   passed=$((passed + $1 - $3)); failed=$((failed + $2 + $3))
 done
-[ -n "${XVFB:-}" ] && kill $XVFB
 echo "$passed passed, $failed failed"
 [ "$failed" -eq 0 ]

@@ -135,7 +135,7 @@ Public Class RecorderTests
     <Fact>
     Public Sub RowsAreSelectedPlayedAndRemoved()
         Config.Recording_OutputFormat = 1
-        Dim file As String = Record(1000).Replace("\", "/")
+        Dim file As String = Record(1500).Replace("\", "/")
         Rows.First.Selected = True
         tab.btnPlay.PerformClick()
         Dim player = CType(GetType(frmMain).GetField("player", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(StreamingAudioRecorder.My.MyProject.Forms.frmMain), MediaControl.AudioPlayer)
