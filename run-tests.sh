@@ -19,7 +19,7 @@ for dll in */tests/bin/Debug/*.Tests.dll; do
     for i in $(seq 100); do [ -s "$display" ] && break; sleep 0.1; done
     export DISPLAY=:$(cat "$display")
   fi
-  out=$(cd "$(dirname "$dll")" && timeout 900 mono "$runner" "$(basename "$dll")" -noshadow -noappdomain -parallel none 2>&1)
+  out=$(cd "$(dirname "$dll")" && timeout 300 mono "$runner" "$(basename "$dll")" -noshadow -noappdomain -parallel none 2>&1)
   [ -n "${XVFB:-}" ] && { kill $XVFB; wait $XVFB 2>/dev/null; }
   echo "$out" | grep -vE '^\s*$'
   echo "$out" | grep -q "Could not open display" && cat "$HOME/xvfb.log"

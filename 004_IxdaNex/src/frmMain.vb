@@ -266,6 +266,10 @@ Partial Public Class frmMain
         Try
             System.Diagnostics.Process.Start(llDownloadURL.Text)
         Catch ex As Exception
+            Try
+                System.Diagnostics.Process.Start("xdg-open", """" & llDownloadURL.Text & """")
+            Catch
+            End Try
 
         End Try
     End Sub

@@ -94,6 +94,21 @@ Public Class UpdaterTests
     End Sub
 
     <Fact>
+    Public Sub TheLinkOpensTheFallbackAddress()
+        Dim opened As String = Path.Combine(folder, "opened.txt")
+        Environment.SetEnvironmentVariable("ZENVITOR_OPENED", opened)
+        Environment.SetEnvironmentVariable("PATH", Path.Combine(Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location), "../../../../stubs/opener") & ":" & Environment.GetEnvironmentVariable("PATH"))
+        form.LoadUpdateInfo()
+        Run("ShowUpdateInfo")
+        GetType(frmMain).GetMethod("llDownloadURL_LinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {form.llDownloadURL, Nothing})
+        For i As Integer = 0 To 30
+            If File.Exists(opened) AndAlso New FileInfo(opened).Length > 0 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal({"http://www.example.com/full"}, File.ReadAllLines(opened))
+    End Sub
+
+    <Fact>
     Public Sub OnlyNamesInsideTheFolderPass()
         Dim inside = GetType(frmMain).GetMethod("IsInsideFolder", BindingFlags.NonPublic Or BindingFlags.Static)
         Assert.True(inside.Invoke(Nothing, {"", "sub/file.dll"}))
