@@ -39,6 +39,15 @@ Public Class CoreAudioTests
         Return Process.GetProcessesByName("ZenvitorAudioRepeater.dll").Select(Function(p) File.ReadAllText(Path.Combine(sound, "relay-" & p.Id & ".txt")).Trim).OrderBy(Function(s) s).ToArray
     End Function
 
+    ' Whether a relay still runs a little after it was killed (Kill does not wait for it to go).
+    Shared Function StillRunning(ByVal audio As CoreAudio) As Boolean
+        For i As Integer = 0 To 40
+            If Not audio.CheckZenvitorAudioRepeaterIsRunning Then Return False
+            Threading.Thread.Sleep(50)
+        Next
+        Return True
+    End Function
+
     <Fact>
     Public Sub SystemSoundRoutesTheVirtualDeviceAndStopRestores()
         Dim audio As New CoreAudio(recorder)
@@ -51,7 +60,7 @@ Public Class CoreAudioTests
         Assert.Equal(relay, Process.GetProcessesByName("ZenvitorAudioRepeater.dll")(0).Id)
         audio.Stop()
         Assert.Equal("0", DefaultPlayback)
-        Assert.False(audio.CheckZenvitorAudioRepeaterIsRunning)
+        Assert.False(StillRunning(audio))
     End Sub
 
     <Fact>
@@ -93,7 +102,7 @@ Public Class CoreAudioTests
         Process.Start("ZenvitorAudioRepeater.dll", "/Input:Line /Output:None")
         Assert.StartsWith("Error: no playback device", Relays(1).Single)
         Assert.False(audio.CheckZenvitorAudioRepeaterIsNoError)
-        Assert.False(audio.CheckZenvitorAudioRepeaterIsRunning)
+        Assert.False(StillRunning(audio))
         audio.SetAudioRepeater(RecordFrom.SystemSound, "Line 1 (Zenvitor_AudioDevice)", "Headphones (USB Audio Device)")
         Assert.StartsWith("Relaying", Relays(1).Single)
         Assert.True(audio.CheckZenvitorAudioRepeaterIsNoError)
