@@ -2,8 +2,8 @@
 # Builds every part, the stand-ins and the tests (All.slnx), then runs each test project under Mono
 # with xunit's console runner, each in its own Xvfb. Last line: "N passed, N failed".
 cd "$(dirname "$0")" || exit 1
-runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 dotnet build All.slnx -nologo -v q -clp:ErrorsOnly || { echo "0 passed, 1 failed"; exit 1; }
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 export MONO_IOMAP=all
 # Settings (Mono's registry), Application.UserAppDataPath and runs' files go to a fresh home.
 export HOME=$(mktemp -d)
