@@ -13,8 +13,9 @@ Public Class UpdaterTests
     ReadOnly form As New frmMain
     ReadOnly port As Integer = New Random().Next(40000, 50000)
 
+    ReadOnly root As String = Path.GetFullPath(Path.Combine(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "../../../.."))
+
     Public Sub New()
-        Dim root As String = Path.GetFullPath(Path.Combine(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "../../../.."))
         Directory.CreateDirectory(Path.Combine(folder, "server"))
         Directory.CreateDirectory(Path.Combine(folder, "base", "Demo"))
         File.WriteAllBytes(Path.Combine(folder, "server", "data.bin"), New Byte(99999) {})
@@ -97,7 +98,7 @@ Public Class UpdaterTests
     Public Sub TheLinkOpensTheFallbackAddress()
         Dim opened As String = Path.Combine(folder, "opened.txt")
         Environment.SetEnvironmentVariable("ZENVITOR_OPENED", opened)
-        Environment.SetEnvironmentVariable("PATH", Path.Combine(Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location), "../../../../stubs/opener") & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Environment.SetEnvironmentVariable("PATH", Path.Combine(root, "stubs/opener") & ":" & Environment.GetEnvironmentVariable("PATH"))
         form.LoadUpdateInfo()
         Run("ShowUpdateInfo")
         GetType(frmMain).GetMethod("llDownloadURL_LinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {form.llDownloadURL, Nothing})
