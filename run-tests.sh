@@ -1,10 +1,11 @@
 #!/bin/bash
 # Builds every part, the stand-ins and the tests (All.slnx), then runs each test project under Mono
-# with xunit's console runner, each in its own Xvfb. Last line: "N passed, N failed".
+# with xunit's console runner and the fonts stand-in, each in its own Xvfb. Last line:
+# "N passed, N failed".
 cd "$(dirname "$0")" || exit 1
 dotnet build All.slnx -nologo -v q -clp:ErrorsOnly || { echo "0 passed, 1 failed"; exit 1; }
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
-export MONO_IOMAP=all
+export MONO_IOMAP=all FONTCONFIG_FILE=$PWD/stubs/fonts/fonts.conf
 # Settings (Mono's registry), Application.UserAppDataPath and runs' files go to a fresh home.
 export HOME=$(mktemp -d)
 unset XDG_CONFIG_HOME

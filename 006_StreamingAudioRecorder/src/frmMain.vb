@@ -18,6 +18,11 @@ Public Class frmMain
         Text = My.Application.Info.ProductName
         Icon = My.Resources.logo
         MyMainForm1.Form = Me
+        ' Mono pads top-level menu items more than Windows: the strip takes its items' width and
+        ' keeps its right edge, left of the minimise button.
+        With MyMainForm1.MenuStrip1
+            .SetBounds(.Right - .GetPreferredSize(Size.Empty).Width, .Top, .GetPreferredSize(Size.Empty).Width, .Height)
+        End With
         Controls.Add(MyTabControl1)
         Controls.Add(MyMainForm1)
     End Sub

@@ -18,6 +18,11 @@ Public Class MainWindowTests
         Assert.Same(window, window.MyMainForm1.Form)
         Assert.True(window.MyTabControl1.Recorder.Visible)
         Assert.True(window.MyTabControl1.Recorder.HasDevice)
+        ' All three menus fit on the strip, and the strip leaves the title bar's buttons free.
+        With window.MyMainForm1
+            Assert.All(.MenuStrip1.Items.Cast(Of ToolStripItem), Sub(item) Assert.Equal(ToolStripItemPlacement.Main, item.Placement))
+            Assert.True(.MenuStrip1.Right <= .btnMin.Left AndAlso .btnMin.Right <= .btnClose.Left AndAlso .btnClose.Right <= .pic_Top.Width)
+        End With
         window.MyMainForm1.AudioRecorderToolStripMenuItem.PerformClick()
         Assert.Equal(Tab.Converter, window.MyTabControl1.MyTabSwitch1.TabStatus)
         Dim minimised As Boolean = False

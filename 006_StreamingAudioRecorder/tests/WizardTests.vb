@@ -16,6 +16,7 @@ Public Class WizardTests
         Config.Recording_RecordFromType = Config.RecordFrom.SystemSound
         Using wizard As New frmWelcomeRecording
             wizard.Show()
+            Assert.True(wizard.GroupBox3.Right <= wizard.ClientSize.Width)
             Assert.Equal({"Speakers (High Definition Audio Device)", "Headphones (USB Audio Device)"}, wizard.cmbPlaybackDevices.Items.Cast(Of String))
             Assert.Equal({"Microphone (High Definition Audio Device)"}, wizard.cmbRecordingDevices.Items.Cast(Of String))
             Assert.Equal("Line 1 (Zenvitor_AudioDevice)", Config.Recording_ZenvitorAudioRecordingDeviceName)
