@@ -1,5 +1,5 @@
 ''' <summary>
-''' Tools > CD Burner: the files to burn, their total minutes, the burner and the writing speed;
+''' Tools > CD Burner: the files to burn, their total minutes and the burner;
 ''' Burn writes them, in order, as the audio tracks of a disc (at most 80 minutes).
 ''' </summary>
 Public Class frmCDBurner
@@ -12,7 +12,6 @@ Public Class frmCDBurner
     Friend WithEvents btnRemove As New clsButton With {.Title = "Remove", .Location = New Point(384, 42), .Size = New Size(75, 24)}
     Friend ReadOnly lblTotal As New Label With {.Location = New Point(16, 170), .AutoSize = True}
     Friend ReadOnly lblBurner As New Label With {.Location = New Point(16, 194), .AutoSize = True}
-    Friend ReadOnly cmbSpeed As New ComboBox With {.Location = New Point(110, 218), .Width = 100, .DropDownStyle = ComboBoxStyle.DropDownList}
     Friend ReadOnly lblMessage As New Label With {.Location = New Point(16, 250), .Size = New Size(360, 30)}
     Friend WithEvents btnBurn As New clsButton With {.Title = "Burn", .Location = New Point(384, 252), .Size = New Size(75, 24)}
     Private ReadOnly minutes As New Dictionary(Of String, Double)
@@ -24,17 +23,14 @@ Public Class frmCDBurner
         StartPosition = FormStartPosition.CenterParent
         ClientSize = New Size(475, 290)
         Icon = My.Resources.logo
-        cmbSpeed.Items.AddRange({"Max", "24x", "16x", "8x", "4x"})
-        cmbSpeed.SelectedIndex = 0
-        Controls.AddRange(New Control() {lstFiles, btnAdd, btnRemove, lblTotal, lblBurner,
-                                         New Label With {.Text = "Writing speed:", .Location = New Point(16, 221), .AutoSize = True}, cmbSpeed, lblMessage, btnBurn, recorder})
+        Controls.AddRange(New Control() {lstFiles, btnAdd, btnRemove, lblTotal, lblBurner, lblMessage, btnBurn, recorder})
         lblBurner.Text = If(recorder.GetCdBurnersCount() > 0, "Burner: " & recorder.GetCdBurnerDesc(0), "Burner: none found")
         If files IsNot Nothing Then AddFiles(files)
         ShowTotal()
     End Sub
 
     Private Sub AddFiles(ByVal files As String())
-        Dim player As New MediaControl.AudioPlayer
+        Dim player As MediaControl.AudioPlayer = frmMain.player
         For Each file As String In files
             player.Open(file)
             minutes(file) = player.Duration() / 60.0

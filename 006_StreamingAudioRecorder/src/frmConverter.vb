@@ -56,6 +56,7 @@ Public Class frmConverter
     Private Sub Treeview_MusicClearAll(ByVal sender As Object, ByVal e As EventArgs) Handles Treeview.MusicClearAll
         lstFiles.Items.Clear()
         Treeview.HasItem = False
+        lstFiles_SelectedIndexChanged(lstFiles, EventArgs.Empty)
     End Sub
 
     ''' <summary>

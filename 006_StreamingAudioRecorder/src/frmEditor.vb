@@ -7,7 +7,7 @@ Public Class frmEditor
     Inherits Form
 
     Private _path As String
-    Private player As New MediaControl.AudioPlayer
+    Private ReadOnly player As MediaControl.AudioPlayer = frmMain.player
     Friend ReadOnly recorder As New AudioSoundRecorder.AudioSoundRecorder
     Friend ReadOnly lblFile As New Label With {.Location = New Point(16, 14), .Size = New Size(380, 18), .AutoEllipsis = True}
     Friend ReadOnly lblDuration As New Label With {.Location = New Point(16, 38), .AutoSize = True}

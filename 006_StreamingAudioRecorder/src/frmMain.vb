@@ -9,7 +9,11 @@ Public Class frmMain
 
     Friend WithEvents MyMainForm1 As New myMainForm With {.Dock = DockStyle.Fill}
     Friend MyTabControl1 As New myTabControl With {.Location = New Point(5, 50), .Size = New Size(454, 515), .Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right}
-    Private player As MediaControl.AudioPlayer
+    ''' <summary>
+    ''' The program's one player: every AudioPlayer drives the same MCI alias, so the tool windows
+    ''' use this one too.
+    ''' </summary>
+    Friend ReadOnly player As New MediaControl.AudioPlayer
 
     Public Sub New()
         FormBorderStyle = FormBorderStyle.None
@@ -52,7 +56,6 @@ Public Class frmMain
     ''' Plays a file through MediaControl's AudioPlayer.
     ''' </summary>
     Public Sub PlayMusic(ByVal path As String)
-        If player Is Nothing Then player = New MediaControl.AudioPlayer
         player.Open(path)
         player.Play()
     End Sub

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' One row of the recorder tab: a recording's title, status, duration and size, the spectrum
-''' area and a stop button. Clicking it selects it and clears the other rows of its panel.
+''' area and a stop button. Clicking or selecting it clears the other rows of its panel.
 ''' </summary>
 Public Class myRecordingItem
     Inherits UserControl
@@ -58,6 +58,11 @@ Public Class myRecordingItem
             Return _selected
         End Get
         Set(ByVal value As Boolean)
+            If value Then
+                For Each item As Control In _owner.Controls
+                    If item IsNot Me AndAlso TypeOf item Is myRecordingItem Then CType(item, myRecordingItem).Selected = False
+                Next
+            End If
             _selected = value
             Panel1.BackColor = If(value, Color.LightSteelBlue, Color.White)
             RaiseEvent SelectedChanged(Me, value)
@@ -100,9 +105,6 @@ Public Class myRecordingItem
     End Sub
 
     Private Sub Item_Click(ByVal sender As Object, ByVal e As EventArgs)
-        For Each item As Control In _owner.Controls
-            If item IsNot Me AndAlso TypeOf item Is myRecordingItem Then CType(item, myRecordingItem).Selected = False
-        Next
         Selected = True
     End Sub
 

@@ -246,7 +246,11 @@ Public Class myTab_Converter
                         .DiscardSilence = False
                     End If
                     'nsAGC
-                    If Config.Recording_AGC Then .EnableAutoGainController(True)
+                    If Config.Recording_AGC Then
+                        .EnableAutoGainController(True)
+                    Else
+                        .EnableAutoGainController(False)
+                    End If
                     .SetRecordingMode(AudioSoundRecorder.enumRecordingModes.modeFileOnly)
                     Dim deviceName As String = Config.Recording_RecordFromDevice
                     If Config.Recording_RecordFromType = Config.RecordFrom.SystemSound Then

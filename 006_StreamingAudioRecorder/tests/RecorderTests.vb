@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports System.Threading
 Imports StreamingAudioRecorder
 Imports Xunit
@@ -80,6 +79,12 @@ Public Class RecorderTests
         Return Double.Parse(text, Globalization.CultureInfo.InvariantCulture)
     End Function
 
+    ' The loudest sample of a 16-bit WAV file that the recorder wrote.
+    Shared Function Peak(ByVal file As String) As Integer
+        Dim data As Byte() = IO.File.ReadAllBytes(file)
+        Return Enumerable.Range(0, (data.Length - 44) \ 2).Max(Function(i) Math.Abs(CInt(BitConverter.ToInt16(data, 44 + 2 * i))))
+    End Function
+
     <Fact>
     Public Sub OnRecordsAfterTheReminderAndOffFinalises()
         Config.Recording_OutputFormat = 1
@@ -98,6 +103,7 @@ Public Class RecorderTests
         Assert.True(tab.btnPlay.Enabled AndAlso tab.btnEdit.Enabled AndAlso tab.btnRemove.Enabled)
         Assert.Equal(output, Path.GetDirectoryName(row.FullName.Replace("\", "/")))
         Assert.InRange(Seconds(row.FullName.Replace("\", "/")), 1.4, 2.2)
+        Assert.InRange(Seconds(row.FullName.Replace("\", "/")) - TimeSpan.Parse(row.Duration).TotalSeconds, -0.0015, 0.0015)
     End Sub
 
     <Fact>
@@ -114,7 +120,18 @@ Public Class RecorderTests
             Dim file As String = Record(1200).Replace("\", "/")
             Assert.EndsWith("." & Config.All_OutputFormat(format).Substring(0, 3).ToLower, file)
             Assert.InRange(Seconds(file), 1.0, 1.8)
+            Assert.Equal(Tools.FormatSize(New FileInfo(file).Length, 2), Rows.Last.FileSize)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub GainControlIsSwitchedOnAndOffForEachSession()
+        Config.Recording_OutputFormat = 1
+        Config.Recording_AGC = True
+        Dim raised As String = Record(600).Replace("\", "/")
+        Config.Recording_AGC = False
+        Dim plain As String = Record(600).Replace("\", "/")
+        Assert.True(Peak(raised) > 1.5 * Peak(plain))
     End Sub
 
     <Fact>
@@ -135,16 +152,22 @@ Public Class RecorderTests
     <Fact>
     Public Sub RowsAreSelectedPlayedAndRemoved()
         Config.Recording_OutputFormat = 1
+        Dim older As String = Record(1000)
         Dim file As String = Record(1500).Replace("\", "/")
-        Rows.First.Selected = True
+        Assert.Equal({False, True}, Rows.Select(Function(row) row.Selected))
         tab.btnPlay.PerformClick()
-        Dim player = CType(GetType(frmMain).GetField("player", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(StreamingAudioRecorder.My.MyProject.Forms.frmMain), MediaControl.AudioPlayer)
+        Dim player As MediaControl.AudioPlayer = StreamingAudioRecorder.My.MyProject.Forms.frmMain.player
         Assert.Equal("playing", player.Status())
         Assert.Equal(1, player.Duration())
-        player.Close()
+        ' The editor closes the one player; the main window does not trip over it afterwards.
+        Using editor As New frmEditor(file)
+            editor.Show()
+            editor.btnClose.PerformClick()
+        End Using
+        Pump(300)
         tab.btnRemove.PerformClick()
-        Assert.Empty(Rows)
-        Assert.False(tab.btnRemove.Enabled)
+        Assert.Equal({older}, Rows.Select(Function(row) row.FullName))
+        Assert.True(tab.btnRemove.Enabled)
         Assert.True(IO.File.Exists(file))
     End Sub
 End Class

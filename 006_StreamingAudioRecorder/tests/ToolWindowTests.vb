@@ -45,7 +45,7 @@ Public Class ToolWindowTests
         Dim file As String = Copy("stubs/sound/capture/microphone.wav")
         Using editor As New frmEditor(file)
             editor.Show()
-            Assert.StartsWith("Duration: 00:00:10.0", editor.lblDuration.Text)
+            Assert.Equal("Duration: 00:00:10.000", editor.lblDuration.Text)
             editor.numStart.Value = 5
             editor.numEnd.Value = 2
             editor.btnTrim.PerformClick()
@@ -54,7 +54,7 @@ Public Class ToolWindowTests
             editor.numEnd.Value = 5
             editor.OutputFile = Path.Combine(folder, "trimmed.wav")
             editor.btnTrim.PerformClick()
-            Assert.Equal(3.0, RecorderTests.Seconds(editor.OutputFile), 1)
+            Assert.Equal(3.0, RecorderTests.Seconds(editor.OutputFile), 3)
             editor.OutputFile = Path.Combine(folder, "rest.mp3")
             editor.btnDelete.PerformClick()
             Assert.InRange(RecorderTests.Seconds(editor.OutputFile), 6.9, 7.2)
@@ -77,6 +77,10 @@ Public Class ToolWindowTests
             converter.lstFiles.SelectedIndex = 1
             Assert.Equal("Duration:" & vbCrLf & " 00:00:04", converter.Treeview.TDuration.Text)
             Assert.Equal("Bitrate:" & vbCrLf & " 32 kbps", converter.Treeview.TBitrate.Text)
+            With converter.Treeview
+                ' Both lines show: the items grow with their text and stay stacked in their panel.
+                Assert.True(.TDuration.Height >= TextRenderer.MeasureText(.TDuration.Text, .TDuration.Font).Height AndAlso .TDuration.Bottom < .TBitrate.Top AndAlso .TBitrate.Bottom < .Expando_Search_History.Height)
+            End With
             converter.txtFolder.Text = output
             For Each format As Integer In {0, 1}
                 converter.cmbFormat.SelectedIndex = format
@@ -85,8 +89,11 @@ Public Class ToolWindowTests
             Next
             converter.Treeview.TaskItem_Remove.PerformClick()
             Assert.Equal(1, converter.lstFiles.Items.Count)
+            converter.lstFiles.SelectedIndex = 0
             converter.Treeview.TaskItem_Clear.PerformClick()
             Assert.Equal(0, converter.lstFiles.Items.Count)
+            Assert.False(converter.Treeview.TaskItem_Trim.Enabled)
+            Assert.Equal("Duration:", converter.Treeview.TDuration.Text)
         End Using
         closer.Dispose()
         Assert.Equal(10.0, RecorderTests.Seconds(Path.Combine(output, "system.mp3")), 0)

@@ -9,7 +9,7 @@ namespace AudioSoundRecorder
 {
     public partial class RecordedSoundInfo
     {
-        const int Rate = 44100, BytesPerMs = 44100 * 4 / 1000;
+        const int Rate = 44100, BytesPerFrame = 4;
         readonly AudioSoundRecorder owner;
         internal byte[] pcm;
         int bitrate;
@@ -37,7 +37,7 @@ namespace AudioSoundRecorder
             if (!File.Exists(strPathname) || Run("ffmpeg", "-v error -i \"" + strPathname + "\" -f s16le -ac 2 -ar 44100 -", data) == null || data.Length == 0)
                 return enumErrorCodes.errCannotCreateFile;
             pcm = data.ToArray();
-            duration = pcm.Length / BytesPerMs;
+            duration = Milliseconds(pcm.Length);
             int.TryParse((Run("ffprobe", "-v error -show_entries format=bit_rate -of csv=p=0 \"" + strPathname + "\"", null) ?? "").Trim(), out bitrate);
             return enumErrorCodes.errNoError;
         }
@@ -45,7 +45,9 @@ namespace AudioSoundRecorder
         /// <summary>The loaded file's bitrate in kbit/s.</summary>
         public int GetBitrate() { return bitrate / 1000; }
 
-        static int Offset(int ms, int length) { return Math.Max(0, Math.Min(length, ms * BytesPerMs)); }
+        static int Milliseconds(int bytes) { return (int)((long)bytes / BytesPerFrame * 1000 / Rate); }
+
+        static int Offset(int ms, int length) { return (int)Math.Max(0, Math.Min(length, (long)ms * Rate / 1000 * BytesPerFrame)); }
 
         /// <summary>Cuts the range out of the loaded sound.</summary>
         public enumErrorCodes RemoveRange(int nStartPosition, int nEndPosition)
@@ -56,7 +58,7 @@ namespace AudioSoundRecorder
             Buffer.BlockCopy(pcm, 0, rest, 0, start);
             Buffer.BlockCopy(pcm, end, rest, start, pcm.Length - end);
             pcm = rest;
-            duration = pcm.Length / BytesPerMs;
+            duration = Milliseconds(pcm.Length);
             return enumErrorCodes.errNoError;
         }
 

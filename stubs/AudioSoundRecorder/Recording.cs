@@ -2,7 +2,8 @@
 // captures the chosen recording device of the stand-in sound system (the WAV file it gives, in a
 // loop) at real-time pace, raising the control's events on the thread that started it. The sound
 // is written as 16-bit PCM; WAV is kept, MP3, OGG, WMA and AAC are encoded by ffmpeg when the
-// recording is finalised. The spectrum and waveform displays are a renderer: they draw nothing.
+// recording is finalised, and the size of the file written is reported then. The spectrum and
+// waveform displays are a renderer: they draw nothing.
 using System;
 using System.Diagnostics;
 using System.IO;
@@ -137,7 +138,7 @@ namespace AudioSoundRecorder
 
         void Record(byte[] capture, int rate, short channels, short bits, string output, enumEncodingFormats format, short threshold, bool discard)
         {
-            int bytesPerMs = rate * channels * bits / 8 / 1000, chunk = bytesPerMs * 100 / (channels * 2) * channels * 2, position = 0;
+            int bytesPerSecond = rate * channels * bits / 8, frame = channels * bits / 8, chunk = bytesPerSecond / 10 / frame * frame, position = 0;
             string pcm = output + ".pcm";
             int written = 0;
             bool? audible = null;
@@ -169,7 +170,7 @@ namespace AudioSoundRecorder
                         data.Write(block, 0, chunk);
                         written += chunk;
                     }
-                    RecordedSound.duration = written / bytesPerMs;
+                    RecordedSound.duration = (int)((long)written * 1000 / bytesPerSecond);
                     Raise(RecordingDuration, new RecordingDurationEventArgs { nDuration = RecordedSound.duration });
                     Raise(RecordingSize, new RecordingSizeEventArgs { nDataSize = written + 44 });
                 }
@@ -178,6 +179,7 @@ namespace AudioSoundRecorder
             Raise(RecordingStopped, new RecordingStoppedEventArgs { bResult = true });
             Raise(RecordingFinalizationStarted);
             LastError = Finalise(pcm, output, rate, channels, bits, format);
+            if (LastError == enumErrorCodes.errNoError) Raise(RecordingSize, new RecordingSizeEventArgs { nDataSize = (int)new FileInfo(output).Length });
             Raise(RecordingFinalizationDone, new RecordingFinalizationDoneEventArgs { nResult = LastError });
         }
 

@@ -1,6 +1,6 @@
 // Stand-in for the XPExplorerBar library (no package of that name is served): Expando, a titled
-// panel that stacks its items under the title, and TaskItem, a link-like button; with the
-// settings that the main program's designer sets.
+// panel that stacks its items under the title, and TaskItem, a link-like button as high as its
+// text; with the settings that the main program's designer sets.
 using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
@@ -69,6 +69,21 @@ namespace XPExplorerBar
         public void BeginInit() { }
         public void EndInit() { BackColor = CustomSettings.NormalBackColor; }
 
+        // With AutoLayout the items stack under the title, as the designer placed them (from 33,
+        // 4 pixels apart), and the panel's height follows them.
+        protected override void OnLayout(LayoutEventArgs e)
+        {
+            base.OnLayout(e);
+            if (!AutoLayout || Controls.Count == 0) return;
+            int top = TitleHeight + 8;
+            foreach (Control item in Controls)
+            {
+                item.Top = top;
+                top = item.Bottom + 4;
+            }
+            Height = top + 7;
+        }
+
         protected override void OnPaint(PaintEventArgs e)
         {
             base.OnPaint(e);
@@ -88,6 +103,13 @@ namespace XPExplorerBar
         }
 
         public TaskItemSettings CustomSettings { get; } = new TaskItemSettings();
+
+        // The item is as high as its text, wrapped at its width (at least one 16-pixel line).
+        protected override void OnTextChanged(System.EventArgs e)
+        {
+            base.OnTextChanged(e);
+            if (Width > 0) Height = System.Math.Max(16, TextRenderer.MeasureText(Text, Font, new Size(Width, 0), TextFormatFlags.WordBreak).Height);
+        }
 
         protected override void OnPaint(PaintEventArgs e)
         {
