@@ -59,6 +59,24 @@ Public Class AudioIdentifyTests
     End Sub
 
     <Fact>
+    Public Sub WritingToAnID3v1OnlyFileKeepsNoOldValues()
+        Dim file As String = Mp3()
+        Using tagFile = TagLib.File.Create(file)
+            tagFile.RemoveTags(TagLib.TagTypes.AllTags)
+            Dim old = CType(tagFile.GetTag(TagLib.TagTypes.Id3v1, True), TagLib.Id3v1.Tag)
+            old.Year = 1987 : old.Comment = "Old comment" : old.Track = 4
+            tagFile.Save()
+        End Using
+        Assert.True(AudioIdentify.write_tags_to_file(file, New GNTags With {.m_title = "New", .m_year = "2014"}, ""))
+        Assert.Equal("2014", AudioIdentify.get_tags_from_File(file).m_year)
+        Using tagFile = TagLib.File.Create(file)
+            For Each tag As TagLib.Tag In {tagFile.GetTag(TagLib.TagTypes.Id3v1), tagFile.GetTag(TagLib.TagTypes.Id3v2)}
+                Assert.Equal({"2014", "", "0"}, {tag.Year.ToString, If(tag.Comment, ""), tag.Track.ToString})
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ClearingAndEmptyTagsRemoveBothTags()
         Dim file As String = Mp3()
         AudioIdentify.write_tags_to_file(file, New GNTags With {.m_title = "x"}, "")

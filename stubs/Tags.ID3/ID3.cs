@@ -54,7 +54,6 @@ namespace Tags.ID3
         {
             this.file = file;
             HaveTag = (file.TagTypesOnDisk & TagTypes.Id3v1) != 0;
-            ClearAll();
             if (!HaveTag) return;
             var tag = (TagLib.Id3v1.Tag)file.GetTag(TagTypes.Id3v1);
             Title = tag.Title ?? "";
@@ -64,17 +63,20 @@ namespace Tags.ID3
             Genre = tag.FirstGenre == null ? (byte)255 : Genres.AudioToIndex(tag.FirstGenre);
         }
 
+        bool cleared;
         public bool HaveTag { get; set; }
-        public string Title { get; set; }
-        public string Artist { get; set; }
-        public string Album { get; set; }
-        public string Year { get; set; }
-        public byte Genre { get; set; }
+        public string Title { get; set; } = "";
+        public string Artist { get; set; } = "";
+        public string Album { get; set; } = "";
+        public string Year { get; set; } = "";
+        public byte Genre { get; set; } = 255;
 
+        /// <summary>Empties the whole tag, comment and track included, when it is saved.</summary>
         public void ClearAll()
         {
             Title = Artist = Album = Year = "";
             Genre = 255;
+            cleared = true;
         }
 
         internal void Apply()
@@ -84,7 +86,10 @@ namespace Tags.ID3
                 file.RemoveTags(TagTypes.Id3v1);
                 return;
             }
+            // A new tag starts empty too: TagLib fills it from the file's ID3v2 tag.
+            bool empty = cleared || file.GetTag(TagTypes.Id3v1) == null;
             var tag = (TagLib.Id3v1.Tag)file.GetTag(TagTypes.Id3v1, true);
+            if (empty) tag.Clear();
             tag.Title = Title;
             tag.Performers = new[] { Artist };
             tag.Album = Album;
@@ -112,9 +117,16 @@ namespace Tags.ID3
                     (AttachedPictureFrame.PictureTypes)frame.Type, new MemoryStream(frame.Data.Data)));
         }
 
+        /// <summary>A new tag starts empty: TagLib fills it from the file's ID3v1 tag.</summary>
         TagLib.Id3v2.Tag Tag
         {
-            get { return tag ?? (tag = (TagLib.Id3v2.Tag)file.GetTag(TagTypes.Id3v2, true)); }
+            get
+            {
+                if (tag != null) return tag;
+                tag = (TagLib.Id3v2.Tag)file.GetTag(TagTypes.Id3v2, true);
+                tag.Clear();
+                return tag;
+            }
         }
 
         public bool HaveTag { get; set; }
