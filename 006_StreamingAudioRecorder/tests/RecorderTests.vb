@@ -131,7 +131,7 @@ Public Class RecorderTests
         Dim raised As String = Record(600).Replace("\", "/")
         Config.Recording_AGC = False
         Dim plain As String = Record(600).Replace("\", "/")
-        Assert.True(Peak(raised) > 1.5 * Peak(plain))
+        Assert.True(Peak(raised) > 1.5 * Peak(plain), Peak(raised) & " " & Peak(plain))
     End Sub
 
     <Fact>
