@@ -128,9 +128,10 @@ Public Class RecorderTests
     Public Sub GainControlIsSwitchedOnAndOffForEachSession()
         Config.Recording_OutputFormat = 1
         Config.Recording_AGC = True
-        Dim raised As String = Record(600).Replace("\", "/")
+        ' Names go by the second: a session of a second or more keeps the next one's apart.
+        Dim raised As String = Record(1000).Replace("\", "/")
         Config.Recording_AGC = False
-        Dim plain As String = Record(600).Replace("\", "/")
+        Dim plain As String = Record(1000).Replace("\", "/")
         Assert.True(Peak(raised) > 1.5 * Peak(plain), Peak(raised) & " " & Peak(plain))
     End Sub
 
