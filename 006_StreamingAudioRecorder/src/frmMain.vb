@@ -25,7 +25,8 @@ Public Class frmMain
         ' Mono pads top-level menu items more than Windows: the strip takes its items' width and
         ' keeps its right edge, left of the minimise button.
         With MyMainForm1.MenuStrip1
-            .SetBounds(.Right - .GetPreferredSize(Size.Empty).Width, .Top, .GetPreferredSize(Size.Empty).Width, .Height)
+            Dim width As Integer = .GetPreferredSize(Size.Empty).Width
+            .SetBounds(.Right - width, .Top, width, .Height)
         End With
         Controls.Add(MyTabControl1)
         Controls.Add(MyMainForm1)

@@ -59,9 +59,7 @@ namespace XPExplorerBar
 
         internal void Add(Control item)
         {
-            int top = TitleHeight + 4;
-            foreach (Control c in Controls) top = System.Math.Max(top, c.Bottom + 2);
-            item.SetBounds(CustomHeaderSettings.Margin, top, Width - 2 * CustomHeaderSettings.Margin, item.Height);
+            item.SetBounds(CustomHeaderSettings.Margin, 0, Width - 2 * CustomHeaderSettings.Margin, 0, BoundsSpecified.X | BoundsSpecified.Width);
             item.Anchor = AnchorStyles.Top | AnchorStyles.Left | AnchorStyles.Right;
             Controls.Add(item);
         }
