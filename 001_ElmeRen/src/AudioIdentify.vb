@@ -44,8 +44,8 @@ Public Class AudioIdentify
 
 
     ''' <summary>
-    ''' Set after the first initialization, so the native session is started once per process with
-    ''' whichever license was picked on that call.
+    ''' Set after the first successful initialization, so the native session is started once per
+    ''' process with whichever license was picked on that call; a failed one is tried again.
     ''' </summary>
     Private Shared GNSDKInitialized As Boolean = False
     Public Shared IdentifyingKeyFrames As Integer() = {15, 60, 120}
@@ -185,6 +185,7 @@ Public Class AudioIdentify
             ' errorMessage.
             If duration < 3 Then
                 errorMessage = "duration is incorrect"
+                If Not wavPath = filePath Then IO.File.Delete(wavPath)
                 Return gnTags
             End If
             Dim seekIdxArray() As Integer = Nothing
@@ -198,8 +199,7 @@ Public Class AudioIdentify
             Next
             Dim gninfo = getGracenoteInfo()
             If Not GNSDKInitialized Then
-                GNSDKInitialize(GracenoteUserDataPath, gninfo.clientID, gninfo.clientTag, gninfo.clientLicenseData)
-                GNSDKInitialized = True
+                GNSDKInitialized = (GNSDKInitialize(GracenoteUserDataPath, gninfo.clientID, gninfo.clientTag, gninfo.clientLicenseData) = 0)
             End If
             ' Offsets are tried in order until one returns text. After six misses the counter
             ' reaches 6 and the loop stops, so at most offsets 0 to 75 are queried.
@@ -516,7 +516,7 @@ Public Class AudioIdentify
                         .HaveTag = False
                     End If
                 End With
-                info.Save()
+                If Not info.Save() Then Return False
                 ' The event passes Nothing as the tag to signal that tags were removed.
                 RaiseEvent eventID3TagsChanged(filePath, Nothing)
                 Return True

@@ -22,7 +22,7 @@ Public Class EasyHttp
         Dim Reader As StreamReader = Nothing
         Dim DataStream As Stream = Nothing
         Dim ResponseStr As String = Nothing
-        Dim EN As ASCIIEncoding = New ASCIIEncoding
+        Dim EN As UTF8Encoding = New UTF8Encoding
         Dim PostDataBytes As Byte() = Nothing
         Dim cc As CookieContainer = New CookieContainer()
 
@@ -38,9 +38,9 @@ Public Class EasyHttp
         End With
 
         'Add data in POST method
-        If Method = HTTPMethod.HTTP_POST AndAlso PostData <> "" AndAlso ContentType = "" Then
-            ContentType = "application/x-www-form-urlencoded"
-            ' ASCII encoding turns non-ASCII characters into "?", so the byte count equals the
+        If Method = HTTPMethod.HTTP_POST AndAlso PostData <> "" Then
+            If ContentType = "" Then ContentType = "application/x-www-form-urlencoded"
+            ' Sent as UTF-8 (without a byte order mark), so the byte count can exceed the
             ' character count.
             PostDataBytes = EN.GetBytes(PostData)
 
@@ -74,6 +74,7 @@ Public Class EasyHttp
 
         Catch ex As WebException
             ' Only WebException is turned into a string here; other exceptions still propagate.
+            If ex.Response IsNot Nothing Then ex.Response.Close()
             Return "Exception:" & ex.Message
         Finally
             If Not IsNothing(Reader) Then

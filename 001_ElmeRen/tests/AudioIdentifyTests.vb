@@ -100,6 +100,11 @@ Public Class AudioIdentifyTests
 
     <Fact>
     Public Sub IdentifyFindsTheCataloguedMp3()
+        ' A session that could not start (the service unreachable) is started again on the next call.
+        GetType(AudioIdentify).GetField("GNSDKInitialized", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, False)
+        Environment.SetEnvironmentVariable("ZENVITOR_GN_CATALOGUE", "/nonexistent")
+        Assert.Equal("", AudioIdentify.get_tags_from_Gracenote(Mp3(), "").m_title)
+        Environment.SetEnvironmentVariable("ZENVITOR_GN_CATALOGUE", Nothing)
         Dim errorMessage As String = ""
         Dim found As GNTags = AudioIdentify.get_tags_from_Gracenote(Mp3(), errorMessage)
         Assert.Equal("* [Identify]:  1, Tone in C *", errorMessage)
@@ -131,18 +136,23 @@ Public Class AudioIdentifyTests
         Dim port As Integer = New Random().Next(30000, 40000)
         Using server As Process = Process.Start(New ProcessStartInfo("python3", "stubs/websites/server.py " & port) With {.WorkingDirectory = Root, .UseShellExecute = False})
             Net.WebRequest.DefaultWebProxy = New Net.WebProxy("127.0.0.1", port)
-            For i As Integer = 0 To 50
-                Try
-                    Using client As New Net.Sockets.TcpClient("127.0.0.1", port)
-                    End Using
-                    Exit For
-                Catch ex As Net.Sockets.SocketException
-                    Threading.Thread.Sleep(100)
-                End Try
-            Next
-            Assert.Contains(">Moon River<", EasyHttp.Send("http://www.goear.com/search.php?q=river&p=0"))
-            Assert.Contains(">Summer Rain<", EasyHttp.Send("http://www.goear.com/search.php", "q=summer&p=0", EasyHttp.HTTPMethod.HTTP_POST))
-            server.Kill()
+            Try
+                For i As Integer = 0 To 50
+                    Try
+                        Using client As New Net.Sockets.TcpClient("127.0.0.1", port)
+                        End Using
+                        Exit For
+                    Catch ex As Net.Sockets.SocketException
+                        Threading.Thread.Sleep(100)
+                    End Try
+                Next
+                Assert.Contains(">Moon River<", EasyHttp.Send("http://www.goear.com/search.php?q=river&p=0"))
+                Assert.Contains(">Summer Rain<", EasyHttp.Send("http://www.goear.com/search.php", "q=summer&p=0", EasyHttp.HTTPMethod.HTTP_POST))
+                ' With its own content type, and with data beyond ASCII.
+                Assert.Contains(">Summer Rain<", EasyHttp.Send("http://www.goear.com/search.php", "q=été&p=0", EasyHttp.HTTPMethod.HTTP_POST, "application/x-www-form-urlencoded"))
+            Finally
+                server.Kill()
+            End Try
         End Using
         Assert.StartsWith("ElmeRen Component, Version", AudioIdentify.Version)
     End Sub

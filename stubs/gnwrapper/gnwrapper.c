@@ -1,7 +1,8 @@
 /* Stand-in for ZenvitorGNWrapper.dll, the native client of the online recognition service.
    GetTags "recognises" a WAV file by a hash (64-bit FNV-1a) of its audio data, looked up in the
    catalogue gncatalogue.txt beside this library (or the file named by ZENVITOR_GN_CATALOGUE);
-   GetDuration reads the WAV header. Built as libZenvitorGNWrapper.so beside ElmeRen.dll. */
+   GetDuration reads the WAV header. Initialize succeeds when that catalogue can be read (the
+   service is reached); until then GetTags finds nothing. Built as libZenvitorGNWrapper.so beside ElmeRen.dll. */
 #define _GNU_SOURCE
 #include <dlfcn.h>
 #include <stdint.h>
@@ -26,10 +27,6 @@ static long wav_data(FILE *f, uint32_t *byte_rate) {
     return -1;
 }
 
-int Initialize(const char *userFilePath, const char *clientId, const char *clientTag, const char *licenseData) {
-    (void)userFilePath; (void)clientTag; (void)licenseData;
-    return clientId && *clientId ? 0 : 1;
-}
 
 void Shutdown(void) {}
 
@@ -48,6 +45,17 @@ static void catalogue_path(char *path, size_t len) {
         snprintf(path, len, "%.*s/gncatalogue.txt", (int)(slash - info.dli_fname), info.dli_fname);
 }
 
+static int initialized;
+
+int Initialize(const char *userFilePath, const char *clientId, const char *clientTag, const char *licenseData) {
+    char path[4096]; FILE *f;
+    (void)userFilePath; (void)clientTag; (void)licenseData;
+    catalogue_path(path, sizeof path);
+    if ((f = fopen(path, "r"))) fclose(f);
+    initialized = clientId && *clientId && f;
+    return initialized ? 0 : 1;
+}
+
 /* Catalogue lines: hash|album|label|title|artist|year|genre. Writes the six fields (empty when
    nothing matches) and returns how many are not empty. The seek offset does not change the hash. */
 int GetTags(const char *filePath, unsigned char *albumTitle, unsigned char *albumLabel, unsigned char *trackTitle,
@@ -55,7 +63,7 @@ int GetTags(const char *filePath, unsigned char *albumTitle, unsigned char *albu
     unsigned char *out[6] = {albumTitle, albumLabel, trackTitle, artist, yearInfo, genreInfo};
     uint64_t hash = 14695981039346656037ULL; uint32_t rate; long size; int c, i, found = 0;
     char path[4096], line[2048], key[32], *field, *rest;
-    FILE *f = fopen(filePath, "rb");
+    FILE *f = initialized ? fopen(filePath, "rb") : NULL;
     (void)seekIdx; (void)coverartPath;
     for (i = 0; i < 6; i++) out[i][0] = 0;
     if (!f) return 0;

@@ -3,7 +3,7 @@
 
 Runs as an HTTP proxy on 127.0.0.1 (point http_proxy at it), so the code's addresses stay as
 they are. It answers as:
-  www.goear.com    search.php?q=KEY&p=PAGE (also as a POST body), tracker758.php?f=ID  (from songs.txt)
+  www.goear.com    search.php?q=KEY&p=PAGE (also as a UTF-8 POST body), tracker758.php?f=ID  (from songs.txt)
   www.mp3tube.net  rss.php                                        (from songs.txt)
   www.support-service.example  licence/check.php: the licence server, which refuses every
                    registration ("INVALID")
@@ -72,7 +72,7 @@ class Handler(SimpleHTTPRequestHandler):
         self.wfile.write(body)
 
     def do_POST(self):
-        self.answer(self.rfile.read(int(self.headers.get("Content-Length") or 0)).decode("latin-1"))
+        self.answer(self.rfile.read(int(self.headers.get("Content-Length") or 0)).decode("utf-8", "replace"))
 
     def do_GET(self):
         self.answer()
