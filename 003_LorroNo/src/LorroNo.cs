@@ -170,9 +170,8 @@ namespace LorroNo
                 {
                     string URL = "http://www.mp3tube.net/rss.php";
                     string s = EasyHttp.Send(URL, "", EasyHttp.HTTPMethod.HTTP_GET, "");
-                    // The response is re-encoded as ASCII before parsing, so non-ASCII characters
-                    // in the feed are saved as '?'.
-                    MemoryStream inStream = new MemoryStream(Encoding.ASCII.GetBytes(s));
+                    // The response is re-encoded as UTF-8 before parsing.
+                    MemoryStream inStream = new MemoryStream(Encoding.UTF8.GetBytes(s));
                     XmlDocument doc = new XmlDocument();
                     // With no resolver, external DTDs and entities are not fetched while loading.
                     doc.XmlResolver = null;
@@ -465,7 +464,7 @@ namespace LorroNo
             StreamReader reader = null;
             Stream stream = null;
             str = null;
-            ASCIIEncoding encoding = new ASCIIEncoding();
+            UTF8Encoding encoding = new UTF8Encoding();
             byte[] bytes = null;
             CookieContainer container = new CookieContainer();
             // Strips the five-character "HTTP_" prefix from the enum name, so HTTP_GET becomes
@@ -473,13 +472,12 @@ namespace LorroNo
             // that is sent.
             request.Method = Method.ToString().Substring(5);
             request.UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 6.0; GoogleT5; User-agent: Mozilla/4.0 (compatible; MSIE 6.0; Windows NT 5.1; SV1; http://bsalsa.com) ; SLCC1; .NET CLR 2.0.50727; .NET CLR 3.0.04506; MAXTHON 2.0)";
-            // A body is written only for a POST with non-empty data and no caller-supplied content
-            // type. In every other case, including a POST with a ContentType given, the request
-            // goes out without a body.
-            if (((Method == HTTPMethod.HTTP_POST) && (Operators.CompareString(PostData, "", false) != 0)) && (Operators.CompareString(ContentType, "", false) == 0))
+            // A body is written only for a POST with non-empty data, as a form unless the caller
+            // gives another content type.
+            if ((Method == HTTPMethod.HTTP_POST) && (Operators.CompareString(PostData, "", false) != 0))
             {
-                ContentType = "application/x-www-form-urlencoded";
-                // The body is ASCII-encoded, so any character outside ASCII is sent as '?'.
+                if (Operators.CompareString(ContentType, "", false) == 0) ContentType = "application/x-www-form-urlencoded";
+                // The body is UTF-8-encoded (without a byte order mark).
                 bytes = encoding.GetBytes(PostData);
                 request.ContentType = ContentType;
                 request.ContentLength = bytes.Length;
@@ -519,6 +517,7 @@ namespace LorroNo
             {
                 ProjectData.SetProjectError(exception3);
                 WebException exception4 = exception3;
+                if (exception4.Response != null) exception4.Response.Close();
                 str2 = "Exception:" + exception4.Message;
                 ProjectData.ClearProjectError();
                 return str2;

@@ -53,6 +53,7 @@ public class LorroNoTests
         Assert.Equal("Moon River", items[2].Title);
         Assert.Equal("Piano cover", items[2].Desc);
         Assert.Equal("http://www.goear.com/listen/bm1003/", items[2].URL);
+        Assert.Equal("Pop single, été", items[7].Desc);
         File.WriteAllText(info.SavePath, "<root><item title=\"x\" link=\"y\"/></root>");
         Assert.Null(info.ReadMp3Xml(info.SavePath));
     }
@@ -63,6 +64,8 @@ public class LorroNoTests
         string page = EasyHttp.Send("http://www.goear.com/search.php", "q=summer+rain&p=0", EasyHttp.HTTPMethod.HTTP_POST);
         Assert.Contains(">Summer Rain<", page);
         Assert.DoesNotContain("Rain On The Roof", page);
+        // With its own content type, and with data beyond ASCII.
+        Assert.Contains(">Summer Rain<", EasyHttp.Send("http://www.goear.com/search.php", "q=été&p=0", EasyHttp.HTTPMethod.HTTP_POST, "application/x-www-form-urlencoded"));
     }
 
     [Fact]
