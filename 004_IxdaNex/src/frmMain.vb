@@ -135,6 +135,7 @@ Partial Public Class frmMain
             'Run Program
             StartProgram()
         Catch ex As Exception
+            MsgBox("Update error:" & ex.Message, MsgBoxStyle.Critical)
         Finally
             End
         End Try
@@ -192,7 +193,7 @@ Partial Public Class frmMain
                 Else
                     '嘗試移動自己到正確位置
                     Try
-                        If File.Exists(AppUpdateFiles(0)) Then File.Delete(AppUpdateFiles(0))
+                        If File.Exists(BasicPath & "\" & AppName & "\" & AppUpdateFiles(0)) Then File.Delete(BasicPath & "\" & AppName & "\" & AppUpdateFiles(0))
                         File.Move(BasicPath & "\" & AppName & "\" & AppUpdateFiles(0) & ".update", BasicPath & "\" & AppName & "\" & AppUpdateFiles(0))
                     Catch ex As Exception
 

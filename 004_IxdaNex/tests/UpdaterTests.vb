@@ -92,6 +92,18 @@ Public Class UpdaterTests
         form.DownloadFile("Demo.exe")
         Assert.Equal("new program", File.ReadAllText(Path.Combine(folder, "base", "Demo", "Demo.exe.update")))
         Assert.False(File.Exists("Demo.exe.update"))
+        ' The program already in the app's folder is replaced before it is started (the text file
+        ' cannot start, and the message box that says so is closed).
+        File.WriteAllText(Path.Combine(folder, "base", "Demo", "Demo.exe"), "old program")
+        Dim closer As New Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToArray
+                                        If f.GetType.Name.Contains("MessageBox") Then f.Close()
+                                    Next
+                                End Sub
+        Run("StartProgram")
+        closer.Dispose()
+        Assert.Equal("new program", File.ReadAllText(Path.Combine(folder, "base", "Demo", "Demo.exe")))
     End Sub
 
     <Fact>
