@@ -98,8 +98,7 @@ namespace MediaControl
 			// formats such as MP3.
 			strCommand ="open \"" + sFileName + "\" type mpegvideo alias MediaFile"; 
 			
-			mciSendString(strCommand,null,0,IntPtr.Zero);
-			bFileIsOpen = true;
+			bFileIsOpen = mciSendString(strCommand,null,0,IntPtr.Zero) == 0;
 		}
 
 		public void Play()

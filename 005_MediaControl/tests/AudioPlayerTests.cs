@@ -33,6 +33,9 @@ public class AudioPlayerTests : IDisposable
         Assert.Equal(5, player.Duration());
         Assert.Equal("stopped", player.Status());
         Assert.Equal(0, player.Position);
+        // A file that cannot be opened leaves the player closed, so Play does not start.
+        player.Open(Path.Combine(Path.GetTempPath(), "missing.wav"));
+        Assert.False(player.bFileIsOpen);
     }
 
     [Fact]
