@@ -80,6 +80,18 @@ Public Class CoreAudioTests
             Assert.True(.HasMicrophone)
             Assert.Equal(2, .Devices.Length)
         End With
+        ' A controller that lists no device: the default still comes from the system.
+        Dim quiet As String = Path.Combine(sound, "quiet")
+        Directory.CreateDirectory(quiet)
+        File.WriteAllText(Path.Combine(quiet, "ZenvitorEndPointController.dll"), "#!/bin/sh" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(quiet, "ZenvitorEndPointController.dll")).WaitForExit()
+        Environment.CurrentDirectory = quiet
+        File.WriteAllText(Path.Combine(sound, "default-playback.txt"), "0")
+        With New CoreAudio(recorder).PlaybackDevice
+            Assert.Empty(.Devices)
+            Assert.Equal("Speakers (High Definition Audio Device)", .DefaultPlaybackDevice_Name)
+        End With
+        Environment.CurrentDirectory = IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location)
     End Sub
 
     <Fact>

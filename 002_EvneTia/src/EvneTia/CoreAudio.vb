@@ -224,7 +224,7 @@ Public Class CoreAudio
     Public Class Playback
 
         Private _arrDevices As ArrayList
-        Public Property Devices As Device()
+        Public Property Devices As Device() = New Device() {}
 
         Public Property DefaultPlaybackDevice_Name As String = ""
         ''' <summary>
@@ -603,7 +603,7 @@ Public Class CoreAudio
 
             End If
 
-            ' Devices stays Nothing when no device was found, not an empty array.
+            ' Devices stays empty when no device was found.
             If _arrDevices.Count > 0 Then
                 For j = 0 To _arrDevices.Count - 1
                     ReDim Preserve Devices(j)
