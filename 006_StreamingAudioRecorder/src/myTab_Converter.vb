@@ -254,12 +254,12 @@ Public Class myTab_Converter
                     .SetRecordingMode(AudioSoundRecorder.enumRecordingModes.modeFileOnly)
                     Dim deviceName As String = Config.Recording_RecordFromDevice
                     If Config.Recording_RecordFromType = Config.RecordFrom.SystemSound Then
-                        ' System-sound capture matches against this configured device name instead
-                        ' of the chosen input device.
-                        deviceName = Config.Recording_ZenvitorAudioRecordingDeviceName
                         If Config.Recording_ZenvitorAudioRecordingDeviceName = "" Then
                             frmWelcomeRecording.ShowDialog()
                         End If
+                        ' System-sound capture matches against this configured device name instead
+                        ' of the chosen input device.
+                        deviceName = Config.Recording_ZenvitorAudioRecordingDeviceName
 
                         If Not Tools.CheckZenvitorAudioRepeaterIsRunning Then
                             Dim j0 As Short

@@ -42,6 +42,8 @@ Public Class RecorderTests
                 RemindersSeen += 1
                 CType(form, frmTrialVersionReminder).btnContinue.PerformClick()
             End If
+            ' The quick-setup wizard, which names the virtual recording device as it opens.
+            If TypeOf form Is frmWelcomeRecording AndAlso form.Visible Then form.Close()
         Next
     End Sub
 
@@ -139,7 +141,7 @@ Public Class RecorderTests
     Public Sub SystemSoundIsRoutedAndItsSilenceDiscarded()
         Config.Recording_OutputFormat = 1
         Config.Recording_RecordFromType = Config.RecordFrom.SystemSound
-        Config.Recording_ZenvitorAudioRecordingDeviceName = "Line 1 (Zenvitor_AudioDevice)"
+        Config.Recording_ZenvitorAudioRecordingDeviceName = ""
         Config.Recording_RealPlaybackDeviceName = "Speakers (High Definition Audio Device)"
         Tools.Audio.KillZenvitorAudioRepeater()
         Config.Recording_DiscardSilence = True
