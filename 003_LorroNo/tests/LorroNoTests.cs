@@ -64,8 +64,8 @@ public class LorroNoTests
         string page = EasyHttp.Send("http://www.goear.com/search.php", "q=summer+rain&p=0", EasyHttp.HTTPMethod.HTTP_POST);
         Assert.Contains(">Summer Rain<", page);
         Assert.DoesNotContain("Rain On The Roof", page);
-        // With its own content type, and with data beyond ASCII.
-        Assert.Contains(">Summer Rain<", EasyHttp.Send("http://www.goear.com/search.php", "q=été&p=0", EasyHttp.HTTPMethod.HTTP_POST, "application/x-www-form-urlencoded"));
+        // Data beyond ASCII.
+        Assert.Contains(">Summer Rain<", EasyHttp.Send("http://www.goear.com/search.php", "q=été&p=0", EasyHttp.HTTPMethod.HTTP_POST));
     }
 
     [Fact]
