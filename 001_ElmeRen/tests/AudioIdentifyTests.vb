@@ -136,16 +136,16 @@ Public Class AudioIdentifyTests
         Dim port As Integer = New Random().Next(30000, 40000)
         Using server As Process = Process.Start(New ProcessStartInfo("python3", "stubs/websites/server.py " & port) With {.WorkingDirectory = Root, .UseShellExecute = False})
             Net.WebRequest.DefaultWebProxy = New Net.WebProxy("127.0.0.1", port)
+            For i As Integer = 0 To 50
+                Try
+                    Using client As New Net.Sockets.TcpClient("127.0.0.1", port)
+                    End Using
+                    Exit For
+                Catch ex As Net.Sockets.SocketException
+                    Threading.Thread.Sleep(100)
+                End Try
+            Next
             Try
-                For i As Integer = 0 To 50
-                    Try
-                        Using client As New Net.Sockets.TcpClient("127.0.0.1", port)
-                        End Using
-                        Exit For
-                    Catch ex As Net.Sockets.SocketException
-                        Threading.Thread.Sleep(100)
-                    End Try
-                Next
                 Assert.Contains(">Moon River<", EasyHttp.Send("http://www.goear.com/search.php?q=river&p=0"))
                 Assert.Contains(">Summer Rain<", EasyHttp.Send("http://www.goear.com/search.php", "q=summer&p=0", EasyHttp.HTTPMethod.HTTP_POST))
                 ' With its own content type, and with data beyond ASCII.

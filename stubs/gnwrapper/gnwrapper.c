@@ -2,7 +2,8 @@
    GetTags "recognises" a WAV file by a hash (64-bit FNV-1a) of its audio data, looked up in the
    catalogue gncatalogue.txt beside this library (or the file named by ZENVITOR_GN_CATALOGUE);
    GetDuration reads the WAV header. Initialize succeeds when that catalogue can be read (the
-   service is reached); until then GetTags finds nothing. Built as libZenvitorGNWrapper.so beside ElmeRen.dll. */
+   service is reached); until then GetTags finds nothing. Built as libZenvitorGNWrapper.so beside
+   ElmeRen.dll. */
 #define _GNU_SOURCE
 #include <dlfcn.h>
 #include <stdint.h>
@@ -27,6 +28,17 @@ static long wav_data(FILE *f, uint32_t *byte_rate) {
     return -1;
 }
 
+static void catalogue_path(char *path, size_t len);
+static int initialized;
+
+int Initialize(const char *userFilePath, const char *clientId, const char *clientTag, const char *licenseData) {
+    char path[4096]; FILE *f;
+    (void)userFilePath; (void)clientTag; (void)licenseData;
+    catalogue_path(path, sizeof path);
+    if ((f = fopen(path, "r"))) fclose(f);
+    initialized = clientId && *clientId && f;
+    return initialized ? 0 : 1;
+}
 
 void Shutdown(void) {}
 
@@ -43,17 +55,6 @@ static void catalogue_path(char *path, size_t len) {
     snprintf(path, len, "gncatalogue.txt");
     if (dladdr((void *)catalogue_path, &info) && info.dli_fname && (slash = strrchr(info.dli_fname, '/')))
         snprintf(path, len, "%.*s/gncatalogue.txt", (int)(slash - info.dli_fname), info.dli_fname);
-}
-
-static int initialized;
-
-int Initialize(const char *userFilePath, const char *clientId, const char *clientTag, const char *licenseData) {
-    char path[4096]; FILE *f;
-    (void)userFilePath; (void)clientTag; (void)licenseData;
-    catalogue_path(path, sizeof path);
-    if ((f = fopen(path, "r"))) fclose(f);
-    initialized = clientId && *clientId && f;
-    return initialized ? 0 : 1;
 }
 
 /* Catalogue lines: hash|album|label|title|artist|year|genre. Writes the six fields (empty when
