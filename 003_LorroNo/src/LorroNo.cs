@@ -61,11 +61,8 @@ namespace LorroNo
                     {
                         this._title = value.Trim();
                     }
-                    catch (Exception exception)
+                    catch (Exception)
                     {
-                        ProjectData.SetProjectError(exception);
-                        Exception exception2 = exception;
-                        ProjectData.ClearProjectError();
                     }
                 }
             }
@@ -82,11 +79,8 @@ namespace LorroNo
                     {
                         this._url = value.Trim();
                     }
-                    catch (Exception exception)
+                    catch (Exception)
                     {
-                        ProjectData.SetProjectError(exception);
-                        Exception exception2 = exception;
-                        ProjectData.ClearProjectError();
                     }
                 }
             }
@@ -103,11 +97,8 @@ namespace LorroNo
                     {
                         this._mp3url = value.Trim();
                     }
-                    catch (Exception exception)
+                    catch (Exception)
                     {
-                        ProjectData.SetProjectError(exception);
-                        Exception exception2 = exception;
-                        ProjectData.ClearProjectError();
                     }
                 }
             }
@@ -124,11 +115,8 @@ namespace LorroNo
                     {
                         this._desc = value.Trim();
                     }
-                    catch (Exception exception)
+                    catch (Exception)
                     {
-                        ProjectData.SetProjectError(exception);
-                        Exception exception2 = exception;
-                        ProjectData.ClearProjectError();
                     }
                 }
             }
@@ -155,11 +143,8 @@ namespace LorroNo
                     {
                         this._path = value.Trim();
                     }
-                    catch (Exception exception)
+                    catch (Exception)
                     {
-                        ProjectData.SetProjectError(exception);
-                        Exception exception2 = exception;
-                        ProjectData.ClearProjectError();
                     }
                 }
             }
@@ -180,61 +165,53 @@ namespace LorroNo
                     // is left as it was.
                     doc.Save(this._path);
                 }
-                catch (Exception exception)
+                catch (Exception)
                 {
-                    ProjectData.SetProjectError(exception);
-                    Exception exception2 = exception;
-                    ProjectData.ClearProjectError();
                 }
             }
 
             public Mp3Info[] ReadMp3Xml(string read_xml_path)
             {
-                Mp3Info[] infoArray3;
+                Mp3Info[] result;
                 try
                 {
-                    XmlNodeList list;
                     Mp3Info[] infoArray = null;
                     XmlDocument document = new XmlDocument();
                     document.XmlResolver = null;
                     document.Load(read_xml_path);
-                    list = document.DocumentElement.SelectNodes("item");
+                    XmlNodeList list = document.DocumentElement.SelectNodes("item");
                     // With an empty list this is -1, so the loop never runs and the method returns
                     // null rather than an empty array.
-                    int num2 = checked(list.Count - 1);
+                    int lastIndex = list.Count - 1;
                     int index = 0;
-                    while (index <= num2)
+                    while (index <= lastIndex)
                     {
-                        string title = list[index].Attributes["title"].Value.ToString().Trim();
-                        string str2 = list[index].Attributes["description"].Value.ToString().Trim();
-                        string str3 = list[index].Attributes["link"].Value.ToString().Trim();
+                        string title = list[index].Attributes["title"].Value.Trim();
+                        string description = list[index].Attributes["description"].Value.Trim();
+                        string link = list[index].Attributes["link"].Value.Trim();
                         // The array grows by one slot per item and keeps the earlier entries. If
                         // any item lacks one of the three attributes, the catch below makes the
                         // whole result null.
-                        infoArray = (Mp3Info[])Utils.CopyArray((Array)infoArray, new Mp3Info[checked(index + 1)]);
+                        infoArray = (Mp3Info[])Utils.CopyArray(infoArray, new Mp3Info[index + 1]);
                         infoArray[index] = new Mp3Info();
                         Mp3Info info = infoArray[index];
                         info.Title = title;
-                        info.Desc = str2;
-                        info.URL = str3;
-                        info = null;
-                        index = checked(index + 1);
+                        info.Desc = description;
+                        info.URL = link;
+                        index++;
                     }
-                    infoArray3 = infoArray;
+                    result = infoArray;
                 }
-                catch (Exception exception)
+                catch (Exception)
                 {
-                    ProjectData.SetProjectError(exception);
-                    Exception exception2 = exception;
-                    infoArray3 = null;
-                    ProjectData.ClearProjectError();
+                    result = null;
                 }
-                return infoArray3;
+                return result;
             }
 
             public string GetMp3Url(string url)
             {
-                string str2;
+                string address;
                 try
                 {
                     if (!url.StartsWith("http://"))
@@ -245,7 +222,7 @@ namespace LorroNo
                     // "/listen/abc123", and the next line keeps "abc123". With no match the
                     // expression is empty, and the id sent is empty too.
                     string expression = func.GetRegExp(url, @"/listen/\w*");
-                    expression = expression.Substring(checked(expression.LastIndexOf("/") + 1)).Trim();
+                    expression = expression.Substring(expression.LastIndexOf("/") + 1).Trim();
                     url = "http://www.goear.com/tracker758.php?f=" + expression;
                     XmlDocument document = new XmlDocument();
                     document.XmlResolver = null;
@@ -253,26 +230,22 @@ namespace LorroNo
                     // Expects a root "songs" with a "song" child carrying a "path" attribute. If
                     // any of these is missing, the catch below runs.
                     XmlNode node = document.SelectSingleNode("/songs/song");
-                    string innerText = node.Attributes["path"].InnerText.Trim();
-                    str2 = innerText;
+                    address = node.Attributes["path"].InnerText.Trim();
                 }
                 catch (Exception exception)
                 {
-                    ProjectData.SetProjectError(exception);
-                    Exception exception2 = exception;
                     // On failure the exception message is returned in place of an address, so
                     // callers get a string either way.
-                    str2 = exception2.Message;
-                    ProjectData.ClearProjectError();
+                    address = exception.Message;
                 }
-                return str2;
+                return address;
             }
 
             private string geturl(string url)
             {
                 string postData = "Company=Zenvitor&VideoUrl=" + url + "&VideoType=5";
-                string str3 = "http://www.support-service.example/support/videohelp/get_youtube.php";
-                return EasyHttp.Send(str3, postData, EasyHttp.HTTPMethod.HTTP_POST, "");
+                string URL = "http://www.support-service.example/support/videohelp/get_youtube.php";
+                return EasyHttp.Send(URL, postData, EasyHttp.HTTPMethod.HTTP_POST, "");
             }
 
             /// <summary>
@@ -304,43 +277,41 @@ namespace LorroNo
 
             private string GetYouTubeVideoID(string url, string result)
             {
-                string str2;
-                string str3 = "";
+                string canonicalLink;
+                string videoID = "";
                 // First source: a 'VIDEO_ID': '...' pair in the page text. The quotes are removed,
                 // and everything after the first ':' is taken.
-                string str = this.GetRegExp(result, @"'VIDEO_ID':.*'").Replace("'", "");
-                if (Operators.CompareString(str, "", false) != 0)
+                string videoIDEntry = this.GetRegExp(result, @"'VIDEO_ID':.*'").Replace("'", "");
+                if (!string.IsNullOrEmpty(videoIDEntry))
                 {
-                    str3 = str.Substring(checked(str.IndexOf(":") + 1)).Trim();
-                    if (Operators.CompareString(str3, "", false) != 0)
+                    videoID = videoIDEntry.Substring(videoIDEntry.IndexOf(":") + 1).Trim();
+                    if (!string.IsNullOrEmpty(videoID))
                     {
-                        return str3;
+                        return videoID;
                     }
                 }
                 if (url.Contains("?"))
                 {
-                    string expression = url;
-                    char[] separator = new char[] { '?' };
                     // Second source: a segment after a '?' that starts with "v=". For
                     // "watch?v=abc&t=1" the segment "v=abc&t=1" is cut at '&', giving "abc".
-                    foreach (string str5 in expression.Split(separator))
+                    foreach (string segment in url.Split('?'))
                     {
-                        if (str5.StartsWith("v="))
+                        if (segment.StartsWith("v="))
                         {
-                            if (str5.Contains("&"))
+                            if (segment.Contains("&"))
                             {
-                                str3 = str5.Substring(0, str5.IndexOf("&")).Replace("v=", "").Trim();
-                                if (Operators.CompareString(str3, "", false) != 0)
+                                videoID = segment.Substring(0, segment.IndexOf("&")).Replace("v=", "").Trim();
+                                if (!string.IsNullOrEmpty(videoID))
                                 {
-                                    return str3;
+                                    return videoID;
                                 }
                             }
                             else
                             {
-                                str3 = str5.Replace("v=", "").Trim();
-                                if (Operators.CompareString(str3, "", false) != 0)
+                                videoID = segment.Replace("v=", "").Trim();
+                                if (!string.IsNullOrEmpty(videoID))
                                 {
-                                    return str3;
+                                    return videoID;
                                 }
                             }
                         }
@@ -348,12 +319,12 @@ namespace LorroNo
                 }
                 // Last source: the canonical link tag. Everything after "v=" is kept, with quotes
                 // removed. Returns "" if all three sources fail.
-                str2 = this.GetRegExp(result, "link.*rel.*canonical.*href=.*\"");
-                if (Operators.CompareString(str2, "", false) != 0)
+                canonicalLink = this.GetRegExp(result, "link.*rel.*canonical.*href=.*\"");
+                if (!string.IsNullOrEmpty(canonicalLink))
                 {
-                    str3 = this.GetRegExp(str2, @"v=.*").Replace("v=", "").Replace("\"", "").Trim();
+                    videoID = this.GetRegExp(canonicalLink, @"v=.*").Replace("v=", "").Replace("\"", "").Trim();
                 }
-                return str3;
+                return videoID;
             }
         }
 
@@ -375,22 +346,20 @@ namespace LorroNo
             public Mp3Info[] Search(string key)
             {
                 // An empty key returns null without any request being made.
-                if (Operators.CompareString(key, "", false) == 0)
+                if (string.IsNullOrEmpty(key))
                 {
                     return null;
                 }
                 int aryIndex = 0;
                 string input = "";
-                aryIndex = 0;
                 this._result = null;
-                int c = 0;
-                short num5 = checked((short)(this.PageCount - 1));
-                for (short I = (short)c; I <= num5; I = checked((short)(I + 1)))
+                short lastPage = (short)(this.PageCount - 1);
+                for (short page = 0; page <= lastPage; page++)
                 {
                     // Spaces and '&' become '+', and '?' is dropped, so the key cannot add or
                     // break query parameters. Repeating this on every page gives the same result.
                     key = key.Replace(" ", "+").Replace("&", "+").Replace("?", "");
-                    string URL = "http://www.goear.com/search.php?q=" + key + "&p=" + Conversions.ToString(I);
+                    string URL = "http://www.goear.com/search.php?q=" + key + "&p=" + Conversions.ToString(page);
                     string result = EasyHttp.Send(URL, "", EasyHttp.HTTPMethod.HTTP_GET, "");
                     // A failed request ends the loop, and the results gathered so far are
                     // returned.
@@ -400,7 +369,7 @@ namespace LorroNo
                     }
                     // A page with no result blocks is taken as the end of the results, and the
                     // search stops there.
-                    if (Operators.CompareString(func.GetRegExp(result, @"<a.title=.*?</div>"), "", false) == 0)
+                    if (string.IsNullOrEmpty(func.GetRegExp(result, @"<a.title=.*?</div>")))
                     {
                         return this._result;
                     }
@@ -412,30 +381,29 @@ namespace LorroNo
                         {
                             Match match = (Match)enumerator.Current;
                             input = match.Value.Trim();
-                            if (Operators.CompareString(input, "", false) != 0)
+                            if (!string.IsNullOrEmpty(input))
                             {
                                 // The href value is taken with its quotes removed and made
                                 // absolute below by prefixing the site root.
-                                string str3 = func.GetRegExp(input, @"\bhref="".*?""");
-                                str3 = str3.Replace("href=", "").Replace("\"", "").Trim();
+                                string link = func.GetRegExp(input, @"\bhref="".*?""");
+                                link = link.Replace("href=", "").Replace("\"", "").Trim();
                                 // The title is the first text after '>' that starts with a word
                                 // character, up to the next '<'. Characters not allowed in file
                                 // names are then removed.
-                                string str4 = func.GetRegExp(input, @"\>\w.*?<");
-                                str4 = func.过滤非法字符(str4.Replace(">", "").Replace("<", "").Trim());
+                                string title = func.GetRegExp(input, @"\>\w.*?<");
+                                title = func.过滤非法字符(title.Replace(">", "").Replace("<", "").Trim());
                                 // Entries missing either a link or a title are skipped, so
                                 // aryIndex counts only the entries kept.
-                                if ((Operators.CompareString(str3, "", false) != 0) && (Operators.CompareString(str4, "", false) != 0))
+                                if (!string.IsNullOrEmpty(link) && !string.IsNullOrEmpty(title))
                                 {
                                     // _result grows by one per kept entry and is indexed from
                                     // aryIndex, which starts at 0 on each call.
-                                    this._result = (Mp3Info[])Utils.CopyArray((Array)this._result, new Mp3Info[checked(aryIndex + 1)]);
+                                    this._result = (Mp3Info[])Utils.CopyArray(this._result, new Mp3Info[aryIndex + 1]);
                                     this._result[aryIndex] = new Mp3Info();
                                     Mp3Info info = this._result[aryIndex];
-                                    info.Title = str4;
-                                    info.URL = "http://www.goear.com/" + str3;
-                                    info = null;
-                                    aryIndex = checked(aryIndex + 1);
+                                    info.Title = title;
+                                    info.URL = "http://www.goear.com/" + link;
+                                    aryIndex++;
                                 }
                             }
                         }
@@ -457,13 +425,11 @@ namespace LorroNo
     {
         public static string Send(string URL, string PostData = "", HTTPMethod Method = HTTPMethod.HTTP_GET, string ContentType = "")
         {
-            string str2;
             HttpWebRequest request = (HttpWebRequest)WebRequest.Create(URL);
             HttpWebResponse response = null;
-            string str = null;
+            string responseText = null;
             StreamReader reader = null;
             Stream stream = null;
-            str = null;
             UTF8Encoding encoding = new UTF8Encoding();
             byte[] bytes = null;
             CookieContainer container = new CookieContainer();
@@ -474,9 +440,9 @@ namespace LorroNo
             request.UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 6.0; GoogleT5; User-agent: Mozilla/4.0 (compatible; MSIE 6.0; Windows NT 5.1; SV1; http://bsalsa.com) ; SLCC1; .NET CLR 2.0.50727; .NET CLR 3.0.04506; MAXTHON 2.0)";
             // A body is written only for a POST with non-empty data, as a form unless the caller
             // gives another content type.
-            if ((Method == HTTPMethod.HTTP_POST) && (Operators.CompareString(PostData, "", false) != 0))
+            if ((Method == HTTPMethod.HTTP_POST) && !string.IsNullOrEmpty(PostData))
             {
-                if (Operators.CompareString(ContentType, "", false) == 0) ContentType = "application/x-www-form-urlencoded";
+                if (string.IsNullOrEmpty(ContentType)) ContentType = "application/x-www-form-urlencoded";
                 // The body is UTF-8-encoded (without a byte order mark).
                 bytes = encoding.GetBytes(PostData);
                 request.ContentType = ContentType;
@@ -489,13 +455,9 @@ namespace LorroNo
                 }
                 catch (Exception exception)
                 {
-                    ProjectData.SetProjectError(exception);
-                    Exception exception2 = exception;
                     // Failures are returned as text starting with "Exception:" instead of being
                     // thrown. Callers such as Search test for that prefix, so keep it unchanged.
-                    str2 = "Exception:" + exception2.Message;
-                    ProjectData.ClearProjectError();
-                    return str2;
+                    return "Exception:" + exception.Message;
                 }
                 finally
                 {
@@ -511,16 +473,12 @@ namespace LorroNo
                 // With BOM detection on, the reader uses the byte-order mark if there is one and
                 // otherwise decodes as UTF-8.
                 reader = new StreamReader(response.GetResponseStream(), true);
-                str = reader.ReadToEnd();
+                responseText = reader.ReadToEnd();
             }
-            catch (WebException exception3)
+            catch (WebException exception)
             {
-                ProjectData.SetProjectError(exception3);
-                WebException exception4 = exception3;
-                if (exception4.Response != null) exception4.Response.Close();
-                str2 = "Exception:" + exception4.Message;
-                ProjectData.ClearProjectError();
-                return str2;
+                if (exception.Response != null) exception.Response.Close();
+                return "Exception:" + exception.Message;
             }
             finally
             {
@@ -529,7 +487,7 @@ namespace LorroNo
                     reader.Close();
                 }
             }
-            return str;
+            return responseText;
         }
 
         public enum HTTPMethod : short
@@ -587,19 +545,19 @@ namespace LorroNo
         /// </summary>
         public static string 过滤非法字符(string str)
         {
-            str = Strings.Replace(str, @"\", "", 1, -1, CompareMethod.Binary);
-            str = Strings.Replace(str, "/", "", 1, -1, CompareMethod.Binary);
-            str = Strings.Replace(str, ":", "", 1, -1, CompareMethod.Binary);
-            str = Strings.Replace(str, "*", "", 1, -1, CompareMethod.Binary);
-            str = Strings.Replace(str, "?", "", 1, -1, CompareMethod.Binary);
-            str = Strings.Replace(str, "\"", "", 1, -1, CompareMethod.Binary);
-            str = Strings.Replace(str, "<", "", 1, -1, CompareMethod.Binary);
-            str = Strings.Replace(str, ">", "", 1, -1, CompareMethod.Binary);
-            str = Strings.Replace(str, "|", "", 1, -1, CompareMethod.Binary);
-            str = Strings.Replace(str, "&", "", 1, -1, CompareMethod.Binary);
-            // CompareString treats null and "" as equal, so both empty and null results come back
-            // as "".
-            if (Operators.CompareString(str, null, false) == 0)
+            str = Strings.Replace(str, @"\", "");
+            str = Strings.Replace(str, "/", "");
+            str = Strings.Replace(str, ":", "");
+            str = Strings.Replace(str, "*", "");
+            str = Strings.Replace(str, "?", "");
+            str = Strings.Replace(str, "\"", "");
+            str = Strings.Replace(str, "<", "");
+            str = Strings.Replace(str, ">", "");
+            str = Strings.Replace(str, "|", "");
+            str = Strings.Replace(str, "&", "");
+            // Strings.Replace gives null for an empty string, so both empty and null results come
+            // back as "".
+            if (string.IsNullOrEmpty(str))
             {
                 return "";
             }
