@@ -30,22 +30,22 @@ Public Class CoreAudio
     ''' stops before it. If nothing matches, the result is empty.
     ''' </summary>
     Private Shared Function Get31String(ByVal content As String) As String
-        Dim str2 As String
+        Dim result As String
         Dim d As Byte() = System.Text.Encoding.Default.GetBytes(content)
         Dim b As Byte() = Nothing
         If (d.Length > 31) Then
-            Dim num As Short = 0
+            Dim index As Short = 0
             Do
-                ReDim Preserve b(CInt(num))
-                b(CInt(num)) = d(CInt(num))
-                num = CShort(num + 1)
-            Loop While (num <= 30)
+                ReDim Preserve b(index)
+                b(index) = d(index)
+                index += 1
+            Loop While (index <= 30)
             Dim s As String = System.Text.Encoding.Default.GetString(b)
-            str2 = System.Text.RegularExpressions.Regex.Match(s, "[\w\s\(\)\-\.\/]+").Value.Trim
+            result = System.Text.RegularExpressions.Regex.Match(s, "[\w\s\(\)\-\.\/]+").Value.Trim
         Else
-            str2 = content
+            result = content
         End If
-        Return str2
+        Return result
     End Function
 
     ''' <summary>
@@ -57,11 +57,9 @@ Public Class CoreAudio
         Dim d As Byte() = System.Text.Encoding.Default.GetBytes(content)
         Dim b As Byte() = Nothing
         For i As Integer = 0 To d.Length - 1 Step 1
-            If (d(i).ToString <> 0) Then
+            If d(i) <> 0 Then
                 ReDim Preserve b(i)
                 b(i) = d(i)
-            Else
-                Dim c As String = d(i).ToString
             End If
         Next
         Return System.Text.Encoding.Default.GetString(b).Trim
