@@ -29,7 +29,7 @@ Public Class AudioIdentify
     <DllImport("ZenvitorGNWrapper.dll", CharSet:=CharSet.Ansi, CallingConvention:=CallingConvention.Cdecl)> _
     Private Shared Function GetTags(ByVal filePath As String, ByVal albumTitle As Byte(), ByVal albumLabel As Byte(), _
                                    ByVal trackTitle As Byte(), ByVal artist As Byte(), ByVal yearInfo As Byte(), _
-                                   ByVal generInfo As Byte(), ByVal seekIdx As Integer, ByVal coverartPath As String) As Integer
+                                   ByVal genreInfo As Byte(), ByVal seekIdx As Integer, ByVal coverartPath As String) As Integer
     End Function
 
     <DllImport("ZenvitorGNWrapper.dll", CharSet:=CharSet.Ansi, CallingConvention:=CallingConvention.Cdecl)> _
@@ -83,8 +83,7 @@ Public Class AudioIdentify
 
     Private Shared Function GetStringFromStream(ByVal stream As Stream) As String
         Dim sr As New StreamReader(stream)
-        Dim str As String = sr.ReadToEnd
-        Return str
+        Return sr.ReadToEnd
     End Function
 
     ''' <summary>
@@ -126,11 +125,11 @@ Public Class AudioIdentify
     ''' </summary>
     Private Shared Function getGracenoteInfo() As GracenoteInfo
         If Not GracenoteInfos Is Nothing Then
-            Dim tmp As New Random
+            Dim random As New Random
             ' The upper bound of Random.Next is exclusive, so the index is always within the
             ' array.
-            Dim count As Integer = tmp.Next(0, GracenoteInfos.Length)
-            Return GracenoteInfos(count)
+            Dim index As Integer = random.Next(0, GracenoteInfos.Length)
+            Return GracenoteInfos(index)
         End If
         Return Nothing
     End Function
@@ -332,7 +331,6 @@ Public Class AudioIdentify
             End Try
 
         Catch ex As Exception
-            Dim tmp As String = ex.ToString
         End Try
 
         Return gnTags
@@ -360,14 +358,14 @@ Public Class AudioIdentify
         Dim width, height As Integer
         width = imgToResize.Width
         height = imgToResize.Height
-        Dim tmp As Double = 1
+        Dim scale As Double = 1
         If width > height Then
-            tmp = width / maxPixel
+            scale = width / maxPixel
         Else
-            tmp = height / maxPixel
+            scale = height / maxPixel
         End If
-        Dim newWidth As Integer = width / tmp
-        Dim newHeight As Integer = height / tmp
+        Dim newWidth As Integer = width / scale
+        Dim newHeight As Integer = height / scale
         Return New Bitmap(imgToResize, New Size(newWidth, newHeight))
     End Function
     ''' <summary>
@@ -388,8 +386,8 @@ Public Class AudioIdentify
         Try
             ' Only AAC and MP3 are written. Other types fall through to the final Return True with
             ' the file untouched.
-            Dim converter As AudioHelp.audioType = AudioHelp.getAudioType(filePath, errorMsg)
-            If converter = AudioHelp.audioType.AAC Or converter = AudioHelp.audioType.MP3 Then
+            Dim audioTp As AudioHelp.audioType = AudioHelp.getAudioType(filePath, errorMsg)
+            If audioTp = AudioHelp.audioType.AAC Or audioTp = AudioHelp.audioType.MP3 Then
                 ' When every field is empty and there is no cover, tags are removed instead of
                 ' being written empty.
                 If tag.m_title = "" AndAlso tag.m_artist = "" AndAlso tag.m_albumTitle = "" AndAlso tag.m_year = "" AndAlso _
