@@ -43,8 +43,8 @@ Partial Public Class frmMain
                     AppUpdateAddress = AppUpdateAddress & "/"
                 End If
 
-                AppUpdateFiles = .Item("AppUpdateFiles").InnerText.Trim.ToString.Split(",")
-                AppDeleteFiles = .Item("AppDeleteFiles").InnerText.Trim.ToString.Split(",")
+                AppUpdateFiles = .Item("AppUpdateFiles").InnerText.Trim.Split(",")
+                AppDeleteFiles = .Item("AppDeleteFiles").InnerText.Trim.Split(",")
 
                 Dim ReinstallFlag As Int16 = .Item("AppReinstall").InnerText
                 If ReinstallFlag = 1 Then AppReinstall = True Else AppReinstall = False

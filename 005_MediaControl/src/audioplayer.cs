@@ -154,7 +154,7 @@ namespace MediaControl
 		public int Duration()
 		{
 			strCommand = "status MediaFile length";
-			mciSendString(strCommand,strBuffer,128,IntPtr.Zero);
+			mciSendString(strCommand,strBuffer,strBuffer.Capacity,IntPtr.Zero);
 
 			int duration = Int32.Parse(strBuffer.ToString());
 			duration = duration /1000;
@@ -203,8 +203,8 @@ namespace MediaControl
 		/// </summary>
 		public string TimeCalculation(int intSecond)
 		{
-			int hh = (int)intSecond/3600;
-			int mm = (int)intSecond/60;
+			int hh = intSecond/3600;
+			int mm = intSecond/60;
 			mm %= 60;
 			intSecond %=60;
 			
