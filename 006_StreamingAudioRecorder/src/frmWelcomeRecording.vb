@@ -93,28 +93,28 @@ Public Class frmWelcomeRecording
             Me.cmbPlaybackDevices.Items.Clear()
             Me.cmbRecordingDevices.Items.Clear()
 
-            Dim mxerCount As Short
+            Dim mixerCount As Short
             Dim s As Short
-            Dim g As String
+            Dim mixerDesc As String
             Dim count As Short
             Dim i As Short
-            Dim y As String
-            mxerCount = Me.audioSoundRecorder1.GetMixersCount()
-            If mxerCount > 0 Then
+            Dim inputDesc As String
+            mixerCount = Me.audioSoundRecorder1.GetMixersCount()
+            If mixerCount > 0 Then
                 PlaybackDevicesArray = New ArrayList
-                For i = 0 To mxerCount - 1
-                    g = Me.audioSoundRecorder1.GetMixerDesc(i).Trim
+                For i = 0 To mixerCount - 1
+                    mixerDesc = Me.audioSoundRecorder1.GetMixerDesc(i).Trim
                     ' Add the description before filtering so array positions stay aligned with
                     ' mixer indices.
-                    PlaybackDevicesArray.Add(g)
+                    PlaybackDevicesArray.Add(mixerDesc)
                     'Filter Virtual Audio Device
-                    If g.Contains("Zenvitor_AudioDevice") = False And g.Contains("Virtual Audio") = False Then
-                        Me.cmbPlaybackDevices.Items.Add(g)
+                    If mixerDesc.Contains("Zenvitor_AudioDevice") = False And mixerDesc.Contains("Virtual Audio") = False Then
+                        Me.cmbPlaybackDevices.Items.Add(mixerDesc)
                     End If
                     ' If several mixers match, the last one wins.
-                    If g.Contains("Zenvitor_AudioDevice") Then
+                    If mixerDesc.Contains("Zenvitor_AudioDevice") Then
                         VirtualDevice_PlaybackDeviceID = i
-                        Log("### Virtual Deivce Name:" & g)
+                        Log("### Virtual Deivce Name:" & mixerDesc)
                         Log("### Virtual Deivce ID:" & i)
                     End If
                 Next
@@ -141,13 +141,13 @@ Public Class frmWelcomeRecording
             count = Me.audioSoundRecorder1.GetInputDevicesCount()
             If count > 0 Then
                 For i = 0 To count - 1
-                    y = Me.audioSoundRecorder1.GetInputDeviceDesc(i).Trim
+                    inputDesc = Me.audioSoundRecorder1.GetInputDeviceDesc(i).Trim
                     ' Add more device for XP, Include WindowsXP Suports Multi-input Device for BUG:Display Incomplete Devices in Device Combo
                     If Not isXP() Then
-                        If y.Contains("Zenvitor_AudioDevice") = False Then
-                            Me.cmbRecordingDevices.Items.Add(y)
+                        If inputDesc.Contains("Zenvitor_AudioDevice") = False Then
+                            Me.cmbRecordingDevices.Items.Add(inputDesc)
                         Else
-                            Config.Recording_ZenvitorAudioRecordingDeviceName = y
+                            Config.Recording_ZenvitorAudioRecordingDeviceName = inputDesc
                         End If
                     Else
                         ' On XP there is one entry per input channel, written as
@@ -159,13 +159,13 @@ Public Class frmWelcomeRecording
                             Dim channelName As String
                             channelName = Me.audioSoundRecorder1.GetInputDeviceChannelDesc(i, s).Trim
                             Dim deviceinfo As String
-                            deviceinfo = channelName & "(" & y & ")"
+                            deviceinfo = channelName & "(" & inputDesc & ")"
                             If deviceinfo.Contains("Zenvitor_AudioDevice") = False Then
                                 Me.cmbRecordingDevices.Items.Add(deviceinfo)
                             Else
                                 ' This stores the device name, not the channel string, and the
                                 ' virtual device is never listed.
-                                Config.Recording_ZenvitorAudioRecordingDeviceName = y
+                                Config.Recording_ZenvitorAudioRecordingDeviceName = inputDesc
                             End If
                         Next
                     End If
